@@ -1,0 +1,81 @@
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Public Async Sub AddLastSum(mycompid As String)
+
+
+        Dim lastsum As String
+
+        ' Searches nested controls; this line or the next throws unless a RichTextBox named
+        ' txtYearID plus the id exists.
+        Dim rc = DirectCast(Me.Controls.Find("txtYearID" & mycompid.ToString, True).FirstOrDefault(), RichTextBox)
+        lastsum = rc.Text
+        ' mycompid must parse as an integer index into AllMachineCompany; that record's CompanyID
+        ' is stored, while the log lines show the index.
+        mySQLiteDatabase.AddSubSumsLocal(mySQLiteDatabase.AllMachineCompany(CInt(mycompid)).CompanyID, lastsum, "")
+        addinlist(mycompid.ToString, DateTime.Now.ToString & "->" & "Update Last for CompanyID:" & mycompid.ToString & "-> Last Sums:" & lastsum)
+        Log.Info("Info", DateTime.Now.ToString & "->" & "Update Last for CompanyID:" & mycompid.ToString & "-> Last Sums:" & lastsum)
+
+
+    End Sub
+    Public Async Sub AddNewCompany(cid As Integer)
+        ' Unchecking fires chkEnable_CheckedChanged, which reports the service as stopped before
+        ' setup opens; nothing is sent if it was already unchecked.
+        Me.chkEnable.Checked = False
+        Try
+
+            Dim frmComp As New frmCompany
+            Dim compid As Integer
+            compid = mySQLiteDatabase.AllMachineCompany(cid).CompanyID
+            frmComp.Text = mySQLiteDatabase.AllMachineCompany(cid).CompanyName
+            frmComp.txtFromCompanyID.Text = compid
+            frmComp.txtCompanyNo.Text = cid
+            frmComp.mySQLiteDatabase = Me.mySQLiteDatabase
+            frmComp.txtMachineID.Text = Me.txtMachineID.Text
+            frmComp.txtSerialNo.Text = Me.txtSerialNo.Text
+            frmComp.chkDemo.Checked = Me.chkDemo.Checked
+            frmComp.chkIgnoreAuth.Checked = Me.chkIgnoreAuth.Checked
+            ' Modeless, so this method returns while the setup window is still open.
+            frmComp.Show()
+            Me.Hide()
+
+        Catch ex As Exception
+            Dim l_ex = ex
+            MessageBox.Show(l_ex.Message.ToString())
+
+        End Try
+    End Sub
+    Private Async Sub chkEnable_CheckedChanged(sender As Object, e As EventArgs) Handles chkEnable.CheckedChanged
+        Try
+            If chkEnable.Checked Then
+                ' Before the SignalR client exists, the state change is not sent.
+                If _clsSingalR IsNot Nothing Then
+                    _clsSingalR.DeamonisRunning(True)
+                End If
+            Else
+                If _clsSingalR IsNot Nothing Then
+                    _clsSingalR.DeamonisRunning(False)
+                End If
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+End Class
+Public Class TimersParameters
+    Public tCommandScheduleID As Long
+    Public tCID As Integer
+    Public tCompanyID As Long
+    Public tSiteID As Integer
+    Public tConnectionString As String
+    Public tSP As String
+    Public tParameters As String
+
+    Public tWS As String
+    Public tExecuteCommand As String
+    Public tStart As Integer
+    Public tEnd As Integer
+    Public tOnlyOnce As Boolean
+    Public tSetupDays As String
+    Public tInterval As Integer
+End Class

@@ -30,19 +30,19 @@ Partial Public Class Form1
     ''' <summary>
     ''' The ID and date buttons for a company both run the same update for that company number.
     ''' </summary>
-    Private Sub btnLastIDC4_Click(sender As Object, e As EventArgs)
+    Private Sub btnLastIDC4_Click(sender As Object, e As EventArgs) Handles btnLastIDC4.Click
         UpdateLocalCompDB(4)
     End Sub
 
-    Private Sub btnLastDateC4_Click(sender As Object, e As EventArgs)
+    Private Sub btnLastDateC4_Click(sender As Object, e As EventArgs) Handles btnLastDateC4.Click
         UpdateLocalCompDB(4)
     End Sub
 
-    Private Sub btnLastIDC5_Click(sender As Object, e As EventArgs)
+    Private Sub btnLastIDC5_Click(sender As Object, e As EventArgs) Handles btnLastIDC5.Click
         UpdateLocalCompDB(5)
     End Sub
 
-    Private Sub btnLastDateC5_Click(sender As Object, e As EventArgs)
+    Private Sub btnLastDateC5_Click(sender As Object, e As EventArgs) Handles btnLastDateC5.Click
         UpdateLocalCompDB(5)
     End Sub
 

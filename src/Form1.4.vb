@@ -196,7 +196,7 @@ Partial Public Class Form1
                         chkEnable.Enabled = True
                         chkEnable.Checked = True
 
-                        mySQLiteDatabase.GetRestMachineDataAndStore(myMid)
+                        GetMachineDataAndStore(myMid)
                         SetTimers()
                     Else
                         Log.Info("Info", DateTime.Now.ToString.ToString + "->Machine Data Updated Locally Not Succesfully")
@@ -216,7 +216,7 @@ Partial Public Class Form1
                     addinlist(0, DateTime.Now.ToString.ToString + "->Starting Job Timer")
                     Log.Info("Info", DateTime.Now.ToString.ToString + "->Starting Job Timer")
 
-                    mySQLiteDatabase.GetRestMachineDataAndStore(myMid)
+                    GetMachineDataAndStore(myMid)
 
                     GetDatabasesAndTabs()
                     SetTimers()

@@ -214,7 +214,7 @@ Partial Public Class Form1
                                                         ' not-local list is then replaced by this reply's
                                                         ' unmarked vouchers. An empty reply leaves the
                                                         ' earlier list in place.
-                                                        mySQLiteDatabase.DeleteAllVoucherNotLocal(mySQLiteDatabase.AllMachineCompany(0).CompanyID)
+                                                        mySQLiteDatabase.DeleteAllVoucherNotLocal(mySQLiteDatabase.AllMachineCompany(i).CompanyID)
                                                     End If
                                                     For k = 0 To lData.Count - 1
                                                         ' VB string comparison treats Nothing as equal to
@@ -294,7 +294,7 @@ Partial Public Class Form1
                                                     Next
                                                     CountYears = lData.Count
                                                     If CountYears > 0 Then
-                                                        mySQLiteDatabase.DeleteAllVoucherNotLocal(mySQLiteDatabase.AllMachineCompany(0).CompanyID)
+                                                        mySQLiteDatabase.DeleteAllVoucherNotLocal(mySQLiteDatabase.AllMachineCompany(i).CompanyID)
                                                     End If
                                                     For k = 0 To lData.Count - 1
                                                         If lData(k).Mark = "" Then

@@ -34,7 +34,7 @@ Partial Public Class Form1
 
             Dim result As DataSet = Await Task.Run(Async Function() As Task(Of DataSet)
                                                        Dim sDate As String = ""
-                                                       Return Nothing
+                                                       Return Await mySQLiteDatabase.GetDataFromServer(cid.ToString(), CompanyID, SiteID, ConnectionString, ExecuteCommand, SP, Parameters, sDate, sDate, sDate, sDate, sDate)
                                                    End Function)
 
 

@@ -113,6 +113,14 @@ Partial Public Class Form1
     End Sub
 
     Public Async Sub UpdateVoucherNotLocalDB(ByVal mycompid As String)
+
+        Dim bb = Controls.Find("txtLastIDNot" & mycompid, True).FirstOrDefault()
+        Dim LastVoucherID = DirectCast(bb, RichTextBox).Text
+
+        mySQLiteDatabase.AddVoucherNotLocal(mySQLiteDatabase.AllMachineCompany(mycompid).CompanyID, "0", "0", LastVoucherID, "", "")
+        addinlist(mycompid.ToString(), DateTime.Now.ToString.ToString() & "->Update VoucherNotLocalDB CompanyID:" & mycompid.ToString() & "-> VoucherID:" & LastVoucherID)
+        Log.Info("Info", DateTime.Now.ToString.ToString() & "->Update VoucherNotLocalDB CompanyID:" & mycompid.ToString() & "-> VoucherID:" & LastVoucherID)
+
     End Sub
 
     Private Async Sub btnLastIDV0_Click(sender As Object, e As EventArgs) Handles btnLastIDV0.Click

@@ -1,0 +1,153 @@
+Imports System.Reflection
+Imports System.Runtime.ExceptionServices
+Imports Microsoft.Data.Sqlite
+Imports PeldeRo
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the program's forms as the program does, on a UI thread of their own, against the
+''' stand-ins of stubs/ (started once, with their state in a fresh folder).
+''' </summary>
+Public Module Harness
+    Public Const MachineID As String = "6f1c2a3e-0d4b-4c7e-9a51-2b7e8f3d1a10"
+    Public Const Serial As String = "00330-80000-00000-AA001"
+    Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
+    Public ReadOnly StubData As String = Path.GetFullPath(Path.Combine(Folder, "..", "..", "..", "stubs", "data"))
+    Public ReadOnly StubWork As String = Path.Combine(Path.GetTempPath(), "peldero-stubs-" & Guid.NewGuid().ToString("N"))
+    Private _started As Boolean
+
+    Public Sub StartStubs()
+        If _started Then Return
+        _started = True
+        PeldeRoStubs.Program.StartAll(StubData, StubWork)
+    End Sub
+
+    Private ReadOnly _work As New Concurrent.BlockingCollection(Of Action)
+    Private _ui As Thread
+
+    ''' <summary>
+    ''' Runs body on the one UI thread of the test run (Windows Forms under Mono binds its
+    ''' synchronization context to the first thread that uses it), then closes its forms;
+    ''' rethrows its failure.
+    ''' </summary>
+    Public Sub RunOnUi(body As Action)
+        If _ui Is Nothing Then
+            _ui = New Thread(Sub()
+                                 SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+                                 Do
+                                     Dim item As Action = Nothing
+                                     If _work.TryTake(item, 10) Then item()
+                                     Application.DoEvents()
+                                 Loop
+                             End Sub) With {.IsBackground = True}
+            _ui.SetApartmentState(ApartmentState.STA)
+            _ui.Start()
+        End If
+        Dim failure As ExceptionDispatchInfo = Nothing
+        Dim done As New ManualResetEventSlim()
+        _work.Add(Sub()
+                      Try
+                          body()
+                      Catch ex As Exception
+                          failure = ExceptionDispatchInfo.Capture(ex)
+                      End Try
+                      For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                          f.Dispose()
+                      Next
+                      done.Set()
+                  End Sub)
+        done.Wait()
+        failure?.Throw()
+    End Sub
+
+    ''' <summary>
+    ''' Lets the message loop run until the condition holds or the time is up.
+    ''' </summary>
+    Public Function Pump(condition As Func(Of Boolean), Optional seconds As Double = 20) As Boolean
+        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
+        Do
+            Application.DoEvents()
+            If condition() Then Return True
+            Thread.Sleep(20)
+        Loop While DateTime.Now < until
+        Return condition()
+    End Function
+
+    ''' <summary>
+    ''' Answers the next message box with OK and gives its text.
+    ''' </summary>
+    Public Function ExpectMessageBox(action As Action) As String
+        Dim text As String = Nothing
+        Dim closer As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler closer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                        If f.GetType().Name.Contains("MessageBox") Then
+                                            text = String.Join(" ", AllControls(f).Select(Function(c) c.Text).Concat({f.Text}))
+                                            f.Close()
+                                            closer.Stop()
+                                        End If
+                                    Next
+                                End Sub
+        closer.Start()
+        action()
+        Pump(Function() text IsNot Nothing, 10)
+        closer.Stop()
+        Return text
+    End Function
+
+    Private Function AllControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    Public Function Field(Of T)(target As Object, name As String) As T
+        Return CType(target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(target), T)
+    End Function
+
+    Public Function Invoke(target As Object, name As String, ParamArray args As Object()) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, args)
+    End Function
+
+    Public Sub ClearLocalFiles()
+        SqliteConnection.ClearAllPools()
+        For Each name As String In {"peldero_data.db", "peldero_machine.db", "peldero_timers.db", "peldero.ini", "peldero_update.sql", "peldero.log"}
+            File.Delete(Path.Combine(Folder, name))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program's main window as the program does, with no local files, and runs its
+    ''' start-up at once instead of after the countdown.
+    ''' </summary>
+    Public Function StartProgram(Optional serialNo As String = Serial) As Form1
+        StartStubs()
+        ClearLocalFiles()
+        PeldeRoStubs.Program.WriteSerial(serialNo)
+        Dim form As Form1 = Global.PeldeRo.My.MyProject.Forms.Form1
+        form.Show()
+        form.Timer2.Stop()
+        form.FirstTimeStart()
+        Pump(Function() form.lblStatus.Text <> "Starting..", 2)
+        Return form
+    End Function
+
+    ''' <summary>
+    ''' Registers the stand-in's machine as a user does (Machine ID, Save Settings) and waits for
+    ''' the company tabs.
+    ''' </summary>
+    Public Function RegisteredProgram() As Form1
+        Dim form As Form1 = StartProgram()
+        form.txtMachineID.Text = MachineID
+        form.btnSaveSettings.PerformClick()
+        Assert.True(Pump(Function() form.Company1.Text = "Beta Foods"), "tabs named")
+        Return form
+    End Function
+
+    Public Function Db(form As Form1) As SQLiteDatabase
+        Return Field(Of SQLiteDatabase)(form, "mySQLiteDatabase")
+    End Function
+
+    Public Function ListText(list As ListBox) As String
+        Return String.Join(vbLf, list.Items.Cast(Of Object))
+    End Function
+End Module

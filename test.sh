@@ -4,5 +4,4 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build tests/PeldeRo.Tests.vbproj -nologo -v q
 cd tests/bin/Debug
-MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x900x24" \
-  mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" PeldeRo.Tests.dll -noshadow
+MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x900x24" mono xunit.console.exe PeldeRo.Tests.dll -noshadow -appdomains denied

@@ -363,9 +363,9 @@ Partial Public Class Form1
                         If mySQLiteDatabase.AllMachineCompanyCommand(CommandToExecIndex).FollowMasterTimer = False Then
                             For CommandTimerIndex As Integer = 0 To mySQLiteDatabase.AllMachineCompanyCommand(CommandToExecIndex).MachineCommandTimers.Count - 1
                                 ' One thread is started per timer row. tmr_Tick receives the
-                                ' TimersParameters object as its single argument. New threads are
-                                ' foreground by default, so running ones keep the process alive.
-                                tmrThread = New Thread(AddressOf tmr_Tick)
+                                ' TimersParameters object as its single argument. The threads run
+                                ' in the background, so closing the program ends them.
+                                tmrThread = New Thread(AddressOf tmr_Tick) With {.IsBackground = True}
 
                                 ' Each thread gets its own parameter object, so no two threads
                                 ' share one.

@@ -102,7 +102,7 @@ Partial Public Class Form1
 
                     Else
                         ' Already run this hour today: keep polling on a new thread.
-                        tmrThread = New Threading.Thread(AddressOf tmr_Tick)
+                        tmrThread = New Threading.Thread(AddressOf tmr_Tick) With {.IsBackground = True}
                         tmrThread.Start(param)
 
                     End If
@@ -110,14 +110,14 @@ Partial Public Class Form1
 
                 Else
                     ' Right day but not the start hour: keep polling.
-                    tmrThread = New Threading.Thread(AddressOf tmr_Tick)
+                    tmrThread = New Threading.Thread(AddressOf tmr_Tick) With {.IsBackground = True}
                     tmrThread.Start(param)
 
                 End If
 
             Else
                 ' Today is not a setup day: keep polling.
-                tmrThread = New Threading.Thread(AddressOf tmr_Tick)
+                tmrThread = New Threading.Thread(AddressOf tmr_Tick) With {.IsBackground = True}
                 tmrThread.Start(param)
             End If
 
@@ -128,7 +128,7 @@ Partial Public Class Form1
             Log.Info("Info", DateTime.Now.ToString.ToString + "->Error (tmr_Tick):" + ex.Message.ToString)
 
             ' A failed check is logged and retried after another full interval.
-            tmrThread = New Threading.Thread(AddressOf tmr_Tick)
+            tmrThread = New Threading.Thread(AddressOf tmr_Tick) With {.IsBackground = True}
             tmrThread.Start(param)
         End Try
     End Sub

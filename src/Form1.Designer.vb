@@ -987,7 +987,7 @@ Partial Class Form1
         Me.CheckBox1.Checked = True
         Me.CheckBox1.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CheckBox1.Location = New System.Drawing.Point(149, 4)
-        Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.Name = "chkS1"
         Me.CheckBox1.Size = New System.Drawing.Size(18, 17)
         Me.CheckBox1.TabIndex = 43
         Me.CheckBox1.UseVisualStyleBackColor = True
@@ -1304,7 +1304,7 @@ Partial Class Form1
         Me.CheckBox2.Checked = True
         Me.CheckBox2.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CheckBox2.Location = New System.Drawing.Point(149, 4)
-        Me.CheckBox2.Name = "CheckBox2"
+        Me.CheckBox2.Name = "chkS2"
         Me.CheckBox2.Size = New System.Drawing.Size(18, 17)
         Me.CheckBox2.TabIndex = 43
         Me.CheckBox2.UseVisualStyleBackColor = True
@@ -1620,7 +1620,7 @@ Partial Class Form1
         Me.CheckBox3.Checked = True
         Me.CheckBox3.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CheckBox3.Location = New System.Drawing.Point(149, 4)
-        Me.CheckBox3.Name = "CheckBox3"
+        Me.CheckBox3.Name = "chkS3"
         Me.CheckBox3.Size = New System.Drawing.Size(18, 17)
         Me.CheckBox3.TabIndex = 43
         Me.CheckBox3.UseVisualStyleBackColor = True
@@ -1936,7 +1936,7 @@ Partial Class Form1
         Me.CheckBox4.Checked = True
         Me.CheckBox4.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CheckBox4.Location = New System.Drawing.Point(149, 4)
-        Me.CheckBox4.Name = "CheckBox4"
+        Me.CheckBox4.Name = "chkS4"
         Me.CheckBox4.Size = New System.Drawing.Size(18, 17)
         Me.CheckBox4.TabIndex = 43
         Me.CheckBox4.UseVisualStyleBackColor = True
@@ -2252,7 +2252,7 @@ Partial Class Form1
         Me.CheckBox5.Checked = True
         Me.CheckBox5.CheckState = System.Windows.Forms.CheckState.Checked
         Me.CheckBox5.Location = New System.Drawing.Point(149, 4)
-        Me.CheckBox5.Name = "CheckBox5"
+        Me.CheckBox5.Name = "chkS5"
         Me.CheckBox5.Size = New System.Drawing.Size(18, 17)
         Me.CheckBox5.TabIndex = 43
         Me.CheckBox5.UseVisualStyleBackColor = True

@@ -83,7 +83,7 @@ Public Module Harness
         AddHandler closer.Tick, Sub()
                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                         If f.GetType().Name.Contains("MessageBox") Then
-                                            text = String.Join(" ", AllControls(f).Select(Function(c) c.Text).Concat({f.Text}))
+                                            text = String.Join(" ", f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(f))))
                                             f.Close()
                                             closer.Stop()
                                         End If
@@ -94,10 +94,6 @@ Public Module Harness
         Pump(Function() text IsNot Nothing, 10)
         closer.Stop()
         Return text
-    End Function
-
-    Private Function AllControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function
 
     Public Function Field(Of T)(target As Object, name As String) As T
@@ -116,8 +112,8 @@ Public Module Harness
     End Sub
 
     ''' <summary>
-    ''' Starts the program's main window as the program does, with no local files, and runs its
-    ''' start-up at once instead of after the countdown.
+    ''' Starts the program's main window as the program does, with no local files, through
+    ''' its countdown and start-up.
     ''' </summary>
     Public Function StartProgram(Optional serialNo As String = Serial) As Form1
         StartStubs()
@@ -125,9 +121,7 @@ Public Module Harness
         PeldeRoStubs.Program.WriteSerial(serialNo)
         Dim form As Form1 = Global.PeldeRo.My.MyProject.Forms.Form1
         form.Show()
-        form.Timer2.Stop()
-        form.FirstTimeStart()
-        Pump(Function() form.lblStatus.Text <> "Starting..", 2)
+        Harness.Invoke(form, "timer2_Tick", form, EventArgs.Empty)
         Return form
     End Function
 

@@ -1,0 +1,98 @@
+Imports System.Text.Json
+Imports PeldeRo
+
+Public Class SyncTests
+    Private Shared Function Received(endpoint As String) As List(Of JsonElement)
+        Dim file As String = Path.Combine(StubWork, "received-" & endpoint & ".jsonl")
+        If Not IO.File.Exists(file) Then Return New List(Of JsonElement)
+        Return IO.File.ReadAllLines(file).Select(Function(l) JsonDocument.Parse(l).RootElement).ToList()
+    End Function
+
+    Private Shared Function Refs(post As JsonElement) As String
+        Return String.Join(",", post.GetProperty("rows").EnumerateArray().Select(Function(r) r.GetProperty("VoucherRef").GetString()))
+    End Function
+
+    Private Shared Sub Sync(form As Form1)
+        form.lblStatus.Text = ""
+        form.btnStart.PerformClick()
+        Assert.True(Pump(Function() form.lblStatus.Text = "Waiting..", 60), "sync finished")
+    End Sub
+
+    ''' <summary>
+    ''' Job 3 and 4: Start runs every command of both companies on their SQL Servers, posts the
+    ''' results, stores what the server confirmed and shows it; a second sync sends only what
+    ''' came after (and the not-local vouchers again); Stop stops the job timer.
+    ''' </summary>
+    <Fact>
+    Public Sub StartSyncsBothCompaniesAndGoesOnWhereItStopped()
+        RunOnUi(Sub()
+                    Dim form As Form1 = RegisteredProgram()
+                    form.chkIgnoreAuth.Checked = False
+                    form.chkYear0.Checked = True
+                    form.chkYear1.Checked = True
+                    Dim vouchersBefore As Integer = Received("UpdateVoucher").Count
+                    Sync(form)
+                    Assert.Contains("peldeRo_SP Received/Added.. 5 Vouchers (Correct:4/Not Correct:1)", ListText(form.myListBox0))
+                    Assert.Contains("peldeRo_SPByLastDate Received/Added.. 3 Vouchers (Correct:2/Not Correct:1)", ListText(form.myListBox1))
+                    Assert.Equal({"1005", "1003", "3002", "5002", "2"}, {form.txtLastIDV0.Text, form.txtLastIDNot0.Text, form.txtLastIDS0.Text, form.txtYearID0.Text, form.txtLastIDC0.Text})
+                    Assert.Equal({"503", "502", "702", "2024-05-06 17:50:00", "6002", "1"}, {form.txtLastIDV1.Text, form.txtLastIDNot1.Text, form.txtLastIDS1.Text, form.txtLastDateS1.Text, form.txtYearID1.Text, form.txtLastIDC1.Text})
+                    Assert.Single(Received("myID_CheckDevice"))
+                    Dim posts = Received("UpdateVoucher").Skip(vouchersBefore).ToList()
+                    Assert.Equal("1001,1002,1003,1004,1005", Refs(posts.First(Function(p) p.GetProperty("company").GetString() = "101")))
+
+                    Dim subsBefore As Integer = Received("UpdateSubsidiaryLedger").Count
+                    Sync(form)
+                    posts = Received("UpdateVoucher").Skip(vouchersBefore + 2).ToList()
+                    Assert.Equal("1003", Refs(posts.Single()))
+                    Assert.Equal(subsBefore, Received("UpdateSubsidiaryLedger").Count)
+                    Assert.Equal("1003", form.txtLastIDNot0.Text)
+                    Assert.True(form.Timer1.Enabled)
+
+                    form.btnStop.PerformClick()
+                    Assert.False(form.Timer1.Enabled)
+                    Assert.Equal("Stopped..", form.lblStatus.Text)
+                End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Job 3's failure: a procedure that fails on the company's server ends the sync with "Error
+    ''' Connection with SQL Server", and the job timer runs again for the next tick.
+    ''' </summary>
+    <Fact>
+    Public Sub FailingProcedureEndsTheSyncAndTheTimerGoesOn()
+        RunOnUi(Sub()
+                    Dim form As Form1 = RegisteredProgram()
+                    Db(form).AllMachineCompanyCommand(0).SP = "peldeRo_Missing"
+                    Sync(form)
+                    Assert.Contains("peldeRo_Missing Error Connection with SQL Server", ListText(form.myListBox0))
+                    Assert.DoesNotContain("Starting Job", ListText(form.myListBox1))
+                    Assert.True(form.Timer1.Enabled)
+                End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Job 5: a timer whose day and hour have come runs its command's SQL on the company's server
+    ''' and posts its procedure's result to the WS endpoint, once that day.
+    ''' </summary>
+    <Fact>
+    Public Sub TimerCommandRunsOnceAtItsHour()
+        RunOnUi(Sub()
+                    Dim form As Form1 = RegisteredProgram()
+                    Dim company As MachineCompany = Db(form).AllMachineCompany(0)
+                    Dim tp As New TimersParameters With {.tCommandScheduleID = 77, .tCID = 0, .tCompanyID = company.CompanyID, .tSiteID = company.SiteID,
+                        .tConnectionString = company.ConnectionString, .tSP = "peldeRo_Sums", .tParameters = "", .tWS = "DailyTotals:m|s|c|v",
+                        .tExecuteCommand = "UPDATE Sums SET Sent = 1 WHERE Sent = 0", .tStart = DateTime.Now.Hour, .tEnd = DateTime.Now.Hour,
+                        .tOnlyOnce = True, .tSetupDays = "0123456", .tInterval = 1}
+                    Dim before As Integer = Received("DailyTotals").Count
+                    Dim batches As String = Path.Combine(StubWork, "batches-AlphaDB.sql")
+                    Dim t As New Thread(Sub() Harness.Invoke(form, "tmr_Tick", tp))
+                    t.Start()
+                    Assert.True(Pump(Function() Received("DailyTotals").Count = before + 1, 20), "posted to the WS endpoint")
+                    Assert.Contains("UPDATE Sums SET Sent = 1 WHERE Sent = 0", File.ReadAllText(batches))
+                    Dim again As New Thread(Sub() Harness.Invoke(form, "tmr_Tick", tp)) With {.IsBackground = True}
+                    again.Start()
+                    Pump(Function() False, 3)
+                    Assert.Equal(before + 1, Received("DailyTotals").Count)
+                End Sub)
+    End Sub
+End Class

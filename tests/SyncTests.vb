@@ -31,12 +31,13 @@ Public Class SyncTests
                     form.chkYear0.Checked = True
                     form.chkYear1.Checked = True
                     Dim vouchersBefore As Integer = Received("UpdateVoucher").Count
+                    Dim checksBefore As Integer = Received("myID_CheckDevice").Count
                     Sync(form)
                     Assert.Contains("peldeRo_SP Received/Added.. 5 Vouchers (Correct:4/Not Correct:1)", ListText(form.myListBox0))
                     Assert.Contains("peldeRo_SPByLastDate Received/Added.. 3 Vouchers (Correct:2/Not Correct:1)", ListText(form.myListBox1))
                     Assert.Equal({"1005", "1003", "3002", "5002", "2"}, {form.txtLastIDV0.Text, form.txtLastIDNot0.Text, form.txtLastIDS0.Text, form.txtYearID0.Text, form.txtLastIDC0.Text})
                     Assert.Equal({"503", "502", "702", "2024-05-06 17:50:00", "6002", "1"}, {form.txtLastIDV1.Text, form.txtLastIDNot1.Text, form.txtLastIDS1.Text, form.txtLastDateS1.Text, form.txtYearID1.Text, form.txtLastIDC1.Text})
-                    Assert.Single(Received("myID_CheckDevice"))
+                    Assert.Equal(checksBefore + 1, Received("myID_CheckDevice").Count)
                     Dim posts = Received("UpdateVoucher").Skip(vouchersBefore).ToList()
                     Assert.Equal("1001,1002,1003,1004,1005", Refs(posts.First(Function(p) p.GetProperty("company").GetString() = "101")))
 
@@ -56,7 +57,8 @@ Public Class SyncTests
 
     ''' <summary>
     ''' Job 3's failure: a procedure that fails on the company's server ends the sync with "Error
-    ''' Connection with SQL Server", and the job timer runs again for the next tick.
+    ''' Connection with SQL Server", and the next sync works again (with "Ignore Mark" ticked, the
+    ''' vouchers without a Mark are stored as local).
     ''' </summary>
     <Fact>
     Public Sub FailingProcedureEndsTheSyncAndTheTimerGoesOn()
@@ -67,6 +69,11 @@ Public Class SyncTests
                     Assert.Contains("peldeRo_Missing Error Connection with SQL Server", ListText(form.myListBox0))
                     Assert.DoesNotContain("Starting Job", ListText(form.myListBox1))
                     Assert.True(form.Timer1.Enabled)
+
+                    Db(form).AllMachineCompanyCommand(0).SP = "peldeRo_SP"
+                    Sync(form)
+                    Assert.Contains("peldeRo_SP Received/Added.. 5 Vouchers (Correct:5/Not Correct:0)", ListText(form.myListBox0))
+                    Assert.Equal({"1005", "0"}, {form.txtLastIDV0.Text, form.txtLastIDNot0.Text})
                 End Sub)
     End Sub
 

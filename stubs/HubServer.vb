@@ -9,10 +9,9 @@ Imports System.Text.Json
 
 Public Class HubServer
     Private Const KeepAliveSeconds As Integer = 10
-    Private Shared _listener As HttpListener
     Private Shared _logPath As String
     Private Shared ReadOnly _logLock As New Object()
-    ' connection token (= connection id) -> cancelled when the client aborts or the hub stops
+    ' connection token (= connection id) -> cancelled when the client aborts
     Private Shared ReadOnly _connections As New ConcurrentDictionary(Of String, CancellationTokenSource)()
 
     ''' <summary>Starts listening on http://127.0.0.1:port/signalr/ and returns at once.</summary>
@@ -21,30 +20,7 @@ Public Class HubServer
         _logPath = Path.Combine(workDir, "hubcalls.log")
         Dim listener As New HttpListener()
         listener.Prefixes.Add("http://127.0.0.1:" & port & "/signalr/")
-        listener.Start()
-        _listener = listener
-        Dim t As New Thread(Sub()
-                                While listener.IsListening
-                                    Try
-                                        Dim ctx = listener.GetContext()
-                                        Task.Run(Function() Handle(ctx))
-                                    Catch
-                                        Exit While
-                                    End Try
-                                End While
-                            End Sub)
-        t.IsBackground = True
-        t.Start()
-    End Sub
-
-    ''' <summary>Stops listening and ends the open transports.</summary>
-    Public Shared Sub [Stop]()
-        For Each cts In _connections.Values
-            cts.Cancel()
-        Next
-        _connections.Clear()
-        If _listener IsNot Nothing Then _listener.Close()
-        _listener = Nothing
+        Program.Serve(listener, Sub(ctx) Handle(ctx))
     End Sub
 
     Private Shared Async Function Handle(ctx As HttpListenerContext) As Task

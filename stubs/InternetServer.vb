@@ -10,7 +10,6 @@ Imports System.Text.Json.Nodes
 Imports System.Text.RegularExpressions
 
 Public Class InternetServer
-    Private Shared listener As HttpListener
     Private Shared dataDir, workDir As String
     Private Shared ReadOnly fileLock As New Object()
     Private Shared ReadOnly caseless As New JsonNodeOptions With {.PropertyNameCaseInsensitive = True}
@@ -26,25 +25,10 @@ Public Class InternetServer
     Public Shared Sub Start(port As Integer, dataDir As String, workDir As String)
         InternetServer.dataDir = dataDir
         InternetServer.workDir = workDir
-        listener = New HttpListener()
+        Dim listener As New HttpListener()
         listener.Prefixes.Add("http://127.0.0.1:" & port & "/api/")
         listener.Prefixes.Add("http://127.0.0.1:" & port & "/demo/")
-        listener.Start()
-        Dim t As New Thread(Sub()
-                                While listener.IsListening
-                                    Try
-                                        Dim ctx = listener.GetContext()
-                                        Task.Run(Sub() Handle(ctx))
-                                    Catch
-                                        Exit While
-                                    End Try
-                                End While
-                            End Sub) With {.IsBackground = True}
-        t.Start()
-    End Sub
-
-    Public Shared Sub [Stop]()
-        If listener IsNot Nothing Then listener.Close()
+        Program.Serve(listener, AddressOf Handle)
     End Sub
 
     Private Shared Sub Handle(ctx As HttpListenerContext)

@@ -17,6 +17,25 @@ Public Module Program
     End Sub
 
     ''' <summary>
+    ''' Starts the listener and hands each request to handle on a task of its own, from a
+    ''' background thread.
+    ''' </summary>
+    Public Sub Serve(listener As Net.HttpListener, handle As Action(Of Net.HttpListenerContext))
+        listener.Start()
+        Dim t As New Thread(Sub()
+                                While listener.IsListening
+                                    Try
+                                        Dim ctx = listener.GetContext()
+                                        Task.Run(Sub() handle(ctx))
+                                    Catch
+                                        Exit While
+                                    End Try
+                                End While
+                            End Sub) With {.IsBackground = True}
+        t.Start()
+    End Sub
+
+    ''' <summary>
     ''' Puts the machine's serial where FindSeralNoOFMachine reads it (under Mono, a file).
     ''' </summary>
     Public Sub WriteSerial(serial As String)

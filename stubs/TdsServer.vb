@@ -24,7 +24,6 @@ Public Class TdsServer
     Private Shared ReadOnly ParamRx As New Regex("@(?<n>\w+)\s+\[?(?<t>\w+)\]?(?:\s*\(\s*(?<l>\w+)\s*(?:,\s*(?<s>\d+)\s*)?\))?(?<r>[^,@]*)")
     Private Shared ReadOnly JsonOut As New JsonSerializerOptions With {.Encoder = JavaScriptEncoder.UnsafeRelaxedJsonEscaping}
     Private Shared ReadOnly Gate As New Object()
-    Private Shared _listener As TcpListener
     Private Shared _seed, _procs As JsonObject
     Private Shared _workDir As String
 
@@ -46,22 +45,16 @@ Public Class TdsServer
         End If
         Dim l As New TcpListener(IPAddress.Loopback, port)
         l.Start()
-        _listener = l
         Dim t As New Thread(Sub()
                                 Try
                                     Do
                                         Dim th As New Thread(AddressOf Serve) With {.IsBackground = True}
                                         th.Start(l.AcceptTcpClient())
                                     Loop
-                                Catch ex As Exception ' the listener was stopped
+                                Catch ex As Exception ' the listener failed
                                 End Try
                             End Sub) With {.IsBackground = True}
         t.Start()
-    End Sub
-
-    Public Shared Sub [Stop]()
-        _listener?.Stop()
-        _listener = Nothing
     End Sub
 
     Private Shared Function StatePath() As String

@@ -1,5 +1,6 @@
 Imports System.Reflection
 Imports System.Runtime.ExceptionServices
+Imports System.Text.Json.Nodes
 Imports Microsoft.Data.Sqlite
 Imports PeldeRo
 
@@ -17,24 +18,80 @@ Public Module Harness
     Public ReadOnly StubWork As String = Path.Combine(Path.GetTempPath(), "peldero-stubs-" & Guid.NewGuid().ToString("N"))
     Private _started As Boolean
 
+    ''' <summary>
+    ''' The longest interval of a timer, in seconds: tmr_Tick sleeps it (in milliseconds) first.
+    ''' </summary>
+    Public Const LongestInterval As Integer = Integer.MaxValue \ 1000
+
+    ''' <summary>
+    ''' Starts the stand-ins on a copy of their data whose timers have the longest interval: the
+    ''' threads that SetTimers starts in every test then sleep past the end of the run, and never
+    ''' reach the local files or the stand-ins of a later test. The test of job 5 gives tmr_Tick a
+    ''' timer of its own.
+    ''' </summary>
     Public Sub StartStubs()
         If _started Then Return
         _started = True
-        PeldeRoStubs.Program.StartAll(StubData, StubWork)
+        Dim data As String = Path.Combine(StubWork, "data")
+        FileIO.FileSystem.CopyDirectory(StubData, data)
+        Dim machines As String = Path.Combine(data, "machines.json")
+        Dim all As JsonNode = JsonNode.Parse(File.ReadAllText(machines))
+        For Each timer As JsonNode In all.AsArray().SelectMany(Function(m) m("MachineCompanies").AsArray()).SelectMany(Function(c) c("MachineCompanyCommands").AsArray()).SelectMany(Function(c) c("MachineCommandTimers").AsArray())
+            timer("Interval") = LongestInterval
+        Next
+        File.WriteAllText(machines, all.ToJsonString())
+        PeldeRoStubs.Program.StartAll(data, StubWork)
     End Sub
+
+    ''' <summary>
+    ''' A synchronization context that counts the Async Subs started under it until they end, and
+    ''' hands their continuations to target (or to the thread pool).
+    ''' </summary>
+    Public Class CountingContext
+        Inherits SynchronizationContext
+        Private ReadOnly _target As SynchronizationContext
+        Public Running As Integer
+
+        Public Sub New(Optional target As SynchronizationContext = Nothing)
+            _target = target
+        End Sub
+
+        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+            If _target Is Nothing Then MyBase.Post(d, state) Else _target.Post(d, state)
+        End Sub
+
+        Public Overrides Sub Send(d As SendOrPostCallback, state As Object)
+            If _target Is Nothing Then MyBase.Send(d, state) Else _target.Send(d, state)
+        End Sub
+
+        Public Overrides Function CreateCopy() As SynchronizationContext
+            Return Me
+        End Function
+
+        Public Overrides Sub OperationStarted()
+            Interlocked.Increment(Running)
+        End Sub
+
+        Public Overrides Sub OperationCompleted()
+            Interlocked.Decrement(Running)
+        End Sub
+    End Class
 
     Private ReadOnly _work As New Concurrent.BlockingCollection(Of Action)
     Private _ui As Thread
+    Private _uiWork As CountingContext
 
     ''' <summary>
     ''' Runs body on the one UI thread of the test run (Windows Forms under Mono binds its
-    ''' synchronization context to the first thread that uses it), then closes its forms;
-    ''' rethrows its failure.
+    ''' synchronization context to the first thread that uses it), waits until the program's
+    ''' Async Subs have ended, stops its hub connection and closes its forms; rethrows the failure.
     ''' </summary>
     Public Sub RunOnUi(body As Action)
         If _ui Is Nothing Then
             _ui = New Thread(Sub()
-                                 SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+                                 _uiWork = New CountingContext(New WindowsFormsSynchronizationContext())
+                                 WindowsFormsSynchronizationContext.AutoInstall = False
+                                 SynchronizationContext.SetSynchronizationContext(_uiWork)
                                  Do
                                      Dim item As Action = Nothing
                                      If _work.TryTake(item, 10) Then item()
@@ -52,6 +109,13 @@ Public Module Harness
                       Catch ex As Exception
                           failure = ExceptionDispatchInfo.Capture(ex)
                       End Try
+                      If Not Pump(Function() _uiWork.Running = 0, 60) AndAlso failure Is Nothing Then
+                          failure = ExceptionDispatchInfo.Capture(New Exception("the program's work still runs after the test"))
+                      End If
+                      Dim program As Form1 = Field(Of Form1)(Global.PeldeRo.My.MyProject.Forms, "m_Form1")
+                      If program IsNot Nothing AndAlso Field(Of clsSignalR)(program, "_clsSingalR") IsNot Nothing Then
+                          Field(Of Object)(Field(Of clsSignalR)(program, "_clsSingalR"), "_connection").Stop()
+                      End If
                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                           f.Dispose()
                       Next

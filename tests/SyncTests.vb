@@ -92,13 +92,23 @@ Public Class SyncTests
                         .tOnlyOnce = True, .tSetupDays = "0123456", .tInterval = 1}
                     Dim before As Integer = Received("DailyTotals").Count
                     Dim batches As String = Path.Combine(StubWork, "batches-AlphaDB.sql")
-                    Dim t As New Thread(Sub() Harness.Invoke(form, "tmr_Tick", tp))
+                    Dim ticks As New CountingContext()
+                    Dim tick As ThreadStart = Sub()
+                                                  SynchronizationContext.SetSynchronizationContext(ticks)
+                                                  Harness.Invoke(form, "tmr_Tick", tp)
+                                              End Sub
+                    Dim t As New Thread(tick)
                     t.Start()
                     Assert.True(Pump(Function() Received("DailyTotals").Count = before + 1, 20), "posted to the WS endpoint")
+                    Assert.True(Pump(Function() ticks.Running = 0), "the run ended")
                     Assert.Contains("UPDATE Sums SET Sent = 1 WHERE Sent = 0", File.ReadAllText(batches))
-                    Dim again As New Thread(Sub() Harness.Invoke(form, "tmr_Tick", tp)) With {.IsBackground = True}
+                    Dim again As New Thread(tick) With {.IsBackground = True}
                     again.Start()
-                    Pump(Function() False, 3)
+                    Pump(Function() Not again.IsAlive)
+                    ' The poll that this check started sleeps one second, then finds no day, and
+                    ' the next sleeps past the end of the run: nothing of this timer runs on.
+                    tp.tSetupDays = "" : tp.tInterval = LongestInterval
+                    Assert.True(Pump(Function() ticks.Running = 0))
                     Assert.Equal(before + 1, Received("DailyTotals").Count)
                 End Sub)
     End Sub

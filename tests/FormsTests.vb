@@ -76,7 +76,7 @@ Public Class FormsTests
                     Dim text As String = ListText(upd.myListBox)
                     Assert.Equal(2, CountOf(text, "SP:peldeRo_CustomerSums Deleted succesfully!"))
                     Assert.Equal(2, CountOf(text, "SP:peldeRo_CustomerSums Copied succesfully!"))
-                    Using state = JsonDocument.Parse(File.ReadAllText(Path.Combine(StubWork, "sqlserver-state.json")))
+                    Using state = JsonDocument.Parse(String.Join(vbLf, StubFileLines("sqlserver-state.json")))
                         Assert.True(state.RootElement.GetProperty("BetaDB").TryGetProperty("peldeRo_CustomerSums", Nothing))
                     End Using
                     upd.Close()

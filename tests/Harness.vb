@@ -44,6 +44,19 @@ Public Module Harness
     End Sub
 
     ''' <summary>
+    ''' The lines of a stand-in's file in StubWork (none before it exists), read so that the
+    ''' stand-ins can go on writing it: Mono keeps Windows' file sharing, and a plain read makes
+    ''' their write fail meanwhile.
+    ''' </summary>
+    Public Function StubFileLines(name As String) As String()
+        Dim file As String = Path.Combine(StubWork, name)
+        If Not IO.File.Exists(file) Then Return {}
+        Using reader As New StreamReader(New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite Or FileShare.Delete))
+            Return reader.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        End Using
+    End Function
+
+    ''' <summary>
     ''' A synchronization context that counts the Async Subs started under it until they end, and
     ''' hands their continuations to target (or to the thread pool).
     ''' </summary>
@@ -109,7 +122,7 @@ Public Module Harness
                       Catch ex As Exception
                           failure = ExceptionDispatchInfo.Capture(ex)
                       End Try
-                      If Not Pump(Function() _uiWork.Running = 0, 60) AndAlso failure Is Nothing Then
+                      If Not Settled() AndAlso failure Is Nothing Then
                           failure = ExceptionDispatchInfo.Capture(New Exception("the program's work still runs after the test"))
                       End If
                       Dim program As Form1 = Field(Of Form1)(Global.PeldeRo.My.MyProject.Forms, "m_Form1")
@@ -136,6 +149,14 @@ Public Module Harness
             Thread.Sleep(20)
         Loop While DateTime.Now < until
         Return condition()
+    End Function
+
+    ''' <summary>
+    ''' Lets the message loop run until none of the program's Async Subs started on the UI thread
+    ''' is still running.
+    ''' </summary>
+    Public Function Settled() As Boolean
+        Return Pump(Function() _uiWork.Running = 0, 60)
     End Function
 
     ''' <summary>
@@ -191,13 +212,14 @@ Public Module Harness
 
     ''' <summary>
     ''' Registers the stand-in's machine as a user does (Machine ID, Save Settings) and waits for
-    ''' the company tabs.
+    ''' the company tabs and the end of the program's work.
     ''' </summary>
     Public Function RegisteredProgram() As Form1
         Dim form As Form1 = StartProgram()
         form.txtMachineID.Text = MachineID
         form.btnSaveSettings.PerformClick()
         Assert.True(Pump(Function() form.Company1.Text = "Beta Foods"), "tabs named")
+        Assert.True(Settled(), "registered")
         Return form
     End Function
 

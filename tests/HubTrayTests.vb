@@ -11,12 +11,14 @@ Public Class HubTrayTests
                     Dim form As Form1 = RegisteredProgram()
                     form.btnSignalR.PerformClick()
                     Assert.True(Pump(Function() form.lblStatus.Text = "SignalR Connected"), "connected")
-                    Dim log As String = Path.Combine(StubWork, "hubcalls.log")
-                    Dim before As Integer = If(File.Exists(log), File.ReadAllLines(log).Length, 0)
+                    Assert.True(Settled())
+                    Dim before As Integer = StubFileLines("hubcalls.log").Length
                     form.chkEnable.Checked = False
-                    Assert.True(Pump(Function() File.Exists(log) AndAlso File.ReadAllLines(log).Skip(before).Any(Function(l) l.EndsWith("DeamonisRunning" & vbTab & "[false]"))))
+                    Assert.True(Settled())
                     form.chkEnable.Checked = True
-                    Assert.True(Pump(Function() File.ReadAllLines(log).Skip(before).Any(Function(l) l.EndsWith("DeamonisRunning" & vbTab & "[true]"))))
+                    Assert.True(Settled())
+                    Assert.Equal({"DeamonisRunning" & vbTab & "[false]", "DeamonisRunning" & vbTab & "[true]"},
+                                 StubFileLines("hubcalls.log").Skip(before).Select(Function(l) String.Join(vbTab, l.Split(vbTab).Skip(3))).ToArray())
                 End Sub)
     End Sub
 

@@ -3,9 +3,7 @@ Imports PeldeRo
 
 Public Class SyncTests
     Private Shared Function Received(endpoint As String) As List(Of JsonElement)
-        Dim file As String = Path.Combine(StubWork, "received-" & endpoint & ".jsonl")
-        If Not IO.File.Exists(file) Then Return New List(Of JsonElement)
-        Return IO.File.ReadAllLines(file).Select(Function(l) JsonDocument.Parse(l).RootElement).ToList()
+        Return StubFileLines("received-" & endpoint & ".jsonl").Select(Function(l) JsonDocument.Parse(l).RootElement).ToList()
     End Function
 
     Private Shared Function Refs(post As JsonElement) As String
@@ -90,8 +88,9 @@ Public Class SyncTests
                         .tConnectionString = company.ConnectionString, .tSP = "peldeRo_Sums", .tParameters = "", .tWS = "DailyTotals:m|s|c|v",
                         .tExecuteCommand = "UPDATE Sums SET Sent = 1 WHERE Sent = 0", .tStart = DateTime.Now.Hour, .tEnd = DateTime.Now.Hour,
                         .tOnlyOnce = True, .tSetupDays = "0123456", .tInterval = 1}
+                    Dim updates As Func(Of Integer) = Function() StubFileLines("batches-AlphaDB.sql").Count(Function(l) l.Contains(tp.tExecuteCommand))
                     Dim before As Integer = Received("DailyTotals").Count
-                    Dim batches As String = Path.Combine(StubWork, "batches-AlphaDB.sql")
+                    Dim updatesBefore As Integer = updates()
                     Dim ticks As New CountingContext()
                     Dim tick As ThreadStart = Sub()
                                                   SynchronizationContext.SetSynchronizationContext(ticks)
@@ -101,7 +100,7 @@ Public Class SyncTests
                     t.Start()
                     Assert.True(Pump(Function() Received("DailyTotals").Count = before + 1, 20), "posted to the WS endpoint")
                     Assert.True(Pump(Function() ticks.Running = 0), "the run ended")
-                    Assert.Contains("UPDATE Sums SET Sent = 1 WHERE Sent = 0", File.ReadAllText(batches))
+                    Assert.Equal(updatesBefore + 1, updates())
                     Dim again As New Thread(tick) With {.IsBackground = True}
                     again.Start()
                     Pump(Function() Not again.IsAlive)
@@ -109,7 +108,7 @@ Public Class SyncTests
                     ' the next sleeps past the end of the run: nothing of this timer runs on.
                     tp.tSetupDays = "" : tp.tInterval = LongestInterval
                     Assert.True(Pump(Function() ticks.Running = 0))
-                    Assert.Equal(before + 1, Received("DailyTotals").Count)
+                    Assert.Equal({before + 1, updatesBefore + 1}, {Received("DailyTotals").Count, updates()})
                 End Sub)
     End Sub
 End Class

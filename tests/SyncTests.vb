@@ -13,7 +13,7 @@ Public Class SyncTests
     Private Shared Sub Sync(form As Form1)
         form.lblStatus.Text = ""
         form.btnStart.PerformClick()
-        Assert.True(Pump(Function() form.lblStatus.Text = "Waiting..", 60), "sync finished")
+        Assert.True(Pump(Function() form.lblStatus.Text = "Waiting..", 60) AndAlso Settled(), "sync finished")
     End Sub
 
     ''' <summary>

@@ -126,9 +126,8 @@ Public Module Harness
                           failure = ExceptionDispatchInfo.Capture(New Exception("the program's work still runs after the test"))
                       End If
                       Dim program As Form1 = Field(Of Form1)(Global.PeldeRo.My.MyProject.Forms, "m_Form1")
-                      If program IsNot Nothing AndAlso Field(Of clsSignalR)(program, "_clsSingalR") IsNot Nothing Then
-                          Field(Of Object)(Field(Of clsSignalR)(program, "_clsSingalR"), "_connection").Stop()
-                      End If
+                      Dim hub As clsSignalR = If(program Is Nothing, Nothing, Field(Of clsSignalR)(program, "_clsSingalR"))
+                      If hub IsNot Nothing Then Field(Of Object)(hub, "_connection").Stop()
                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                           f.Dispose()
                       Next

@@ -83,6 +83,7 @@ Partial Public Class Form1
             ' Failures are logged and swallowed, so the caller cannot tell whether the table
             ' was cleared.
             Log.Error("Error", DateTime.Now.ToString.ToString() + "-> ERROR:  CreateLocalTimers:" + ex.Message.ToString())
+            LocalTimersDBConnection?.Close()
         End Try
 
     End Sub

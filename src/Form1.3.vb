@@ -100,14 +100,9 @@ Partial Public Class Form1
 
                             mySQLiteDatabase.AllMachineCompany.Add(mySQLiteDatabase.AllMachines.MachineCompanies(mci))
 
-                            ' This takes the text between "DATABASE=" and ";CONNECT TIMEOUT",
-                            ' case-insensitively. For "Server=x;Database=Sales;Connect
-                            ' Timeout=30", "DATABASE=" is at 10, so the start is 19; ";CONNECT
-                            ' TIMEOUT" is at 24, so the length is 24 - 10 - 9 = 5, giving "Sales".
-                            ' If either marker is missing, InStr gives 0, the length goes
-                            ' negative, Mid throws, and the whole refresh stops in the inner
-                            ' catch.
-                            Dim CatalogString As String = Mid(mySQLiteDatabase.AllMachines.MachineCompanies(mci).ConnectionString, InStr(UCase(mySQLiteDatabase.AllMachines.MachineCompanies(mci).ConnectionString), "DATABASE=") + 9, InStr(UCase(mySQLiteDatabase.AllMachines.MachineCompanies(mci).ConnectionString), ";CONNECT TIMEOUT") - InStr(UCase(mySQLiteDatabase.AllMachines.MachineCompanies(mci).ConnectionString), "DATABASE=") - 9)
+                            ' The database name of the connection string, for example "Sales" for
+                            ' "Server=x;Database=Sales", whatever the order of its parts.
+                            Dim CatalogString As String = New Microsoft.Data.SqlClient.SqlConnectionStringBuilder(mySQLiteDatabase.AllMachines.MachineCompanies(mci).ConnectionString).InitialCatalog
 
 
                             ' AllMachineCompany(mci) is the same object as MachineCompanies(mci)
@@ -348,7 +343,7 @@ Partial Public Class Form1
 
     ' Timer 
     Public Async Sub SetTimers()
-        ' An exception anywhere in the loops stops further thread creation with nothing logged.
+        ' An exception anywhere in the loops stops further thread creation and is logged.
         ' Threads already started keep running.
         Try
 
@@ -359,8 +354,9 @@ Partial Public Class Form1
 
                 For CompanyIndex As Integer = 0 To mySQLiteDatabase.AllMachineCompany.Count - 1
                     For CommandToExecIndex As Integer = 0 To mySQLiteDatabase.AllMachineCompanyCommand.Count - 1
-                        ' Commands with FollowMasterTimer set get no thread of their own here.
-                        If mySQLiteDatabase.AllMachineCompanyCommand(CommandToExecIndex).FollowMasterTimer = False Then
+                        ' Commands with FollowMasterTimer set get no thread of their own here, and
+                        ' a command runs only on the company it belongs to.
+                        If mySQLiteDatabase.AllMachineCompanyCommand(CommandToExecIndex).FollowMasterTimer = False AndAlso mySQLiteDatabase.AllMachineCompanyCommand(CommandToExecIndex).MachineCompanyID = mySQLiteDatabase.AllMachineCompany(CompanyIndex).MachineCompanyID Then
                             For CommandTimerIndex As Integer = 0 To mySQLiteDatabase.AllMachineCompanyCommand(CommandToExecIndex).MachineCommandTimers.Count - 1
                                 ' One thread is started per timer row. tmr_Tick receives the
                                 ' TimersParameters object as its single argument. The threads run
@@ -399,7 +395,7 @@ Partial Public Class Form1
 
             End If
         Catch ex As Exception
-
+            Log.Error("Error", DateTime.Now.ToString.ToString() + "-> ERROR:  SetTimers:" + ex.Message.ToString())
         End Try
 
 

@@ -97,11 +97,15 @@ Partial Public Class Form1
                         If (myTimersParameters.tSP <> "") Then
                             Await MakeTheJobForTimers(myTimersParameters.tCID, myTimersParameters.tCompanyID, myTimersParameters.tSiteID, myTimersParameters.tConnectionString, myTimersParameters.tExecuteCommand, myTimersParameters.tSP, myTimersParameters.tParameters, myTimersParameters.tWS)
                         End If
+                        ' Run: keep polling for the next setup day.
+                        tmrThread = New Threading.Thread(AddressOf tmr_Tick) With {.IsBackground = True}
+                        tmrThread.Start(param)
                         ' CALL SP
 
 
                     Else
                         ' Already run this hour today: keep polling on a new thread.
+                        msConnection.Close()
                         tmrThread = New Threading.Thread(AddressOf tmr_Tick) With {.IsBackground = True}
                         tmrThread.Start(param)
 
@@ -142,10 +146,9 @@ Partial Public Class Form1
 
         ' Timer1 is stopped while the job runs; FinishTheJob starts it again.
         lblStatus.Text = "Processing.." : Timer1.Stop() : indicatorButton.BackColor = Color.Green
-        Await MakeTheJob()
-        Application.DoEvents()
         Try
-
+            Await MakeTheJob()
+            Application.DoEvents()
         Catch ex As Exception
             Log.Error("Error", DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
             addinlist(0, DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
@@ -228,6 +231,8 @@ Partial Public Class Form1
             End If
 
         Catch ex As Exception
+            Log.Error("Error", DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
+            addinlist(0, DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
         End Try
 
     End Sub

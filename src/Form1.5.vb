@@ -35,6 +35,7 @@ Partial Public Class Form1
                 ' A missing key or value gives Nothing, so the exception goes to the handler below
                 ' and the result is "".
                 getValue = UserKey.GetValue("ProductId").ToString()
+                UserKey.Close()
                 addinlist(0, DateTime.Now.ToString & "->Serial Find:" & getValue)
                 Log.Info("Info", DateTime.Now.ToString & "->Serial Find:" & getValue)
             Catch ex As Exception
@@ -157,8 +158,9 @@ Partial Public Class Form1
                 End If
 
             Catch ex As Exception
-                ' Any failure during lookup returns "" and leaves the checkbox and timers as they
-                ' were.
+                ' Any failure during lookup is logged, returns "" and leaves the checkbox and
+                ' timers as they were.
+                Log.Info("Info", DateTime.Now.ToString & "->Error Finding Machine:" & ex.Message.ToString)
                 ret = ""
             End Try
 
@@ -174,7 +176,7 @@ Partial Public Class Form1
 
             If chkEnable.Checked = True Then
                 ' The timer is stopped so ticks cannot overlap while the job is awaited. Only the
-                ' two idle branches below restart it here.
+                ' two idle branches below and the error handler restart it here.
                 Timer1.Stop()
                 ' DayOfWeek converts to 0 for Sunday through 6 for Saturday, and InStr looks for
                 ' that digit anywhere in the text. For example, "12345" allows Monday to Friday. A
@@ -182,7 +184,8 @@ Partial Public Class Form1
                 If InStr(txtSetupDays.Text, CType([Enum].Parse(GetType(DayOfWeek), Now.DayOfWeek.ToString()), Integer).ToString()) > 0 Then
                     ' The upper test compares against Hour - 1, so the hour after SetupHourTo
                     ' still runs. With From 8 and To 17, jobs run from 08:00 until 18:59.
-                    ' Non-numeric text makes CInt throw, and that exception is rethrown.
+                    ' Non-numeric text makes CInt throw; the handler below logs it and starts the
+                    ' timer again.
                     If CInt(txtSetupHourFrom.Text) <= Now.Hour And CInt(txtSetupHourTo.Text) >= Now.Hour - 1 Then
                         indicatorButton.BackColor = Color.Green
                         Await MakeTheJob()
@@ -199,8 +202,9 @@ Partial Public Class Form1
             End If
 
         Catch ex As Exception
-            Throw
-
+            Log.Error("Error", DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
+            addinlist(0, DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
+            Timer1.Start()
         End Try
     End Sub
 
@@ -216,8 +220,8 @@ Partial Public Class Form1
             addinlist(i.ToString(), DateTime.Now.ToString & "->Sending Data on Internet Server")
             Log.Info("Info", DateTime.Now.ToString & "->Sending Data on Internet Server")
             Dim client As HttpClient = New HttpClient(handler)
-            ' The long timeout allows for slow server processing. Until it expires, this call
-            ' blocks.
+            ' The long timeout allows for slow server processing. The form stays responsive while
+            ' the call is awaited.
             client.Timeout = TimeSpan.FromMinutes(20)
             Try
                 Dim LocalServer As String = ""
@@ -230,9 +234,9 @@ Partial Public Class Form1
 
                 End If
                 Dim content As StringContent = New StringContent(MachineData.ToString(), Encoding.UTF8, "application/x-www-form-urlencoded")
-                Dim response As HttpResponseMessage = client.PostAsync(LocalServer, content).GetAwaiter().GetResult()
+                Dim response As HttpResponseMessage = Await client.PostAsync(LocalServer, content)
 
-                Dim responseString As String = response.Content.ReadAsStringAsync().GetAwaiter().GetResult()
+                Dim responseString As String = Await response.Content.ReadAsStringAsync()
                 ' A non-success status logs nothing for this company.
                 If response.IsSuccessStatusCode Then
                     Dim responseContent As String = response.Content.ReadAsStringAsync().Result

@@ -262,6 +262,8 @@ Partial Public Class Form1
                                                     Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Error:" + wsV.message)
                                                 End If
                                             Else 'Error On Security
+                                                addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
+                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
                                             End If
                                         End If
                                     ElseIf mySQLiteDatabase.AllMachineCompanyCommand(j).SP = "peldeRo_SPByLastDate" Then
@@ -326,6 +328,8 @@ Partial Public Class Form1
                                                     Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Error:" + wsV.message)
                                                 End If
                                             Else 'Error On Security
+                                                addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
+                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
                                             End If
                                         End If
 

@@ -145,9 +145,12 @@ Partial Public Class Form1
                                         ' AggregateException.
                                         Dim result0 = client.PostAsync(endpoint, content).GetAwaiter.GetResult()
                                         Dim jsonResponse = result0.Content.ReadAsStringAsync.GetAwaiter.GetResult()
-                                        ' A non-success status is not written anywhere.
+                                        ' A non-success status is logged with the status code.
                                         If result0.IsSuccessStatusCode Then
                                             Log.Info("Info", DateTime.Now.ToString().ToString() & "->" & SP & " Data Received Succesfully from Internet Server")
+                                        Else
+                                            addinlist(cid.ToString(), DateTime.Now.ToString().ToString() & "->" & SP & " Error Data Connection To Internet Server:" & result0.StatusCode.ToString())
+                                            Log.Info("Info", DateTime.Now.ToString().ToString() & "->" & SP & " Error Data Connection To Internet Server:" & result0.StatusCode.ToString())
                                         End If
                                     Catch ex As Exception
                                         addinlist(cid.ToString(), DateTime.Now.ToString().ToString() & "->" & SP & " Error Data Connection To Internet Server:" & ex.Message.ToString())
@@ -209,7 +212,7 @@ Partial Public Class Form1
                 textBoxV.Text = LastVoucherID
 
                 Dim LastVoucherDate As String = Await Me.mySQLiteDatabase.GetLastVoucherDate(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last Voucher Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last VoucherID:" & LastVoucherID)
+                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last Voucher Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last Voucher Date:" & LastVoucherDate)
                 ' A missing date stays empty instead of becoming "0".
                 If LastVoucherDate = "" Then LastVoucherDate = ""
                 Dim controlDV As Object = Me.Controls.Find("txtLastDateV" & i.ToString(), True).FirstOrDefault()
@@ -224,15 +227,15 @@ Partial Public Class Form1
                 textBoxS.Text = LastSubLedsID
 
                 Dim LastSubLedsDate As String = Await Me.mySQLiteDatabase.GetLastSubLedsDate(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last Subs Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last SubLedID:" & LastSubLedsID)
-                If LastSubLedsDate = "" Then LastSubLedsID = ""
+                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last Subs Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last Subs Date:" & LastSubLedsDate)
+                If LastSubLedsDate = "" Then LastSubLedsDate = ""
                 Dim controlSD As Object = Me.Controls.Find("txtLastDateS" & i.ToString(), True).FirstOrDefault()
                 Dim textBoxSD = DirectCast(controlSD, RichTextBox)
                 textBoxSD.Text = LastSubLedsDate
 
 
                 Dim LastCompaniesID As String = Await Me.mySQLiteDatabase.GetLastCompaniesID(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last CompanyRef for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last SubLedID:" & LastSubLedsID)
+                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last CompanyRef for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last CompanyRef:" & LastCompaniesID)
                 If LastCompaniesID = "" Then LastCompaniesID = "0"
                 Dim controlC As Object = Me.Controls.Find("txtLastIDC" & i.ToString(), True).FirstOrDefault()
                 Dim textBoxC = DirectCast(controlC, RichTextBox)
@@ -240,8 +243,8 @@ Partial Public Class Form1
 
 
                 Dim LastCompaniesDate As String = Await Me.mySQLiteDatabase.GetLastCompaniesDate(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last Company Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last SubLedID:" & LastSubLedsID)
-                If LastCompaniesDate = "" Then LastCompaniesID = ""
+                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last Company Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last Company Date:" & LastCompaniesDate)
+                If LastCompaniesDate = "" Then LastCompaniesDate = ""
                 Dim controlDC As Object = Me.Controls.Find("txtLastDateC" & i.ToString(), True).FirstOrDefault()
                 Dim textBoxDC = DirectCast(controlDC, RichTextBox)
                 textBoxDC.Text = LastCompaniesDate

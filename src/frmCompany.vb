@@ -88,7 +88,7 @@ Public Class frmCompany
                         ' gets Now, and any other type gets Nothing.
                         myParamDict.TryGetValue(tempParamName, tempParamValue)
                         If param.SqlDbType = SqlDbType.UniqueIdentifier Then
-                            If tempParamName = "" Then
+                            If String.IsNullOrEmpty(tempParamValue) Then
                                 param.Value = DBNull.Value
                             Else
                                 param.Value = New Guid(tempParamValue)
@@ -302,10 +302,10 @@ Public Class frmCompany
                 MyUrl = mySQLiteDatabase._LocalPath + "UpdateVoucher"
             End If
             Dim myContent = New StringContent(contentString.ToString, Encoding.UTF8, "application/x-www-form-urlencoded")
-            ' GetResult blocks the calling thread until the response arrives.
-            Dim response As HttpResponseMessage = client.PostAsync(MyUrl, myContent).GetAwaiter().GetResult()
+            ' Awaiting the post keeps the form responsive until the response arrives.
+            Dim response As HttpResponseMessage = Await client.PostAsync(MyUrl, myContent)
             '' Read response
-            Dim res As String = response.Content.ReadAsStringAsync().GetAwaiter().GetResult()
+            Dim res As String = Await response.Content.ReadAsStringAsync()
             If response.IsSuccessStatusCode Then
                 addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")
                 Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")
@@ -330,22 +330,21 @@ Public Class frmCompany
                             ' Mark Code" is ticked.
                             If chkIgnoreAuth.Checked = True Then
                                 trackCountTotalVouchersCorrect = trackCountTotalVouchersCorrect + 1
-                                ' Each handled voucher moves txtLastViD forward, so the box ends
-                                ' on the last VoucherRef returned. The next run sends it as
-                                ' LastID.
-                                txtLastViD.Text = myVouchers(V).VoucherRef
+                                ' Each voucher taken moves txtLastViD forward until the first one
+                                ' to receive again, so the box ends before it. The next run sends
+                                ' it as LastID.
+                                If trackCountTotalVouchersNotCorrect = 0 Then txtLastViD.Text = myVouchers(V).VoucherRef
                                 addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "VoucherRef(mark ignored):" + myVouchers(V).VoucherRef + " added succefully")
                                 Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "VoucherRef(mark ignored):" + myVouchers(V).VoucherRef + " added succefully")
                             Else
                                 trackCountTotalVouchersNotCorrect = trackCountTotalVouchersNotCorrect + 1
-                                txtLastViD.Text = myVouchers(V).VoucherRef
                                 addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "VoucherRef(with mark):" + myVouchers(V).VoucherRef + " added to receive again later")
                                 Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "VoucherRef:" + myVouchers(V).VoucherRef + " added to receive again later")
 
                             End If
                         Else
                             trackCountTotalVouchersCorrect = trackCountTotalVouchersCorrect + 1
-                            txtLastViD.Text = myVouchers(V).VoucherRef
+                            If trackCountTotalVouchersNotCorrect = 0 Then txtLastViD.Text = myVouchers(V).VoucherRef
                             addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "VoucherRef(have mark):" + myVouchers(V).VoucherRef + " added succefully")
                             Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "VoucherRef(have mark):" + myVouchers(V).VoucherRef + " added succefully")
 
@@ -372,9 +371,9 @@ Public Class frmCompany
                 MyUrl = mySQLiteDatabase._LocalPath + "UpdateSubsidiaryLedger"
             End If
             Dim myContent = New StringContent(contentString.ToString, Encoding.UTF8, "application/x-www-form-urlencoded")
-            Dim response As HttpResponseMessage = client.PostAsync(MyUrl, myContent).GetAwaiter().GetResult()
+            Dim response As HttpResponseMessage = Await client.PostAsync(MyUrl, myContent)
             '' Read response
-            Dim res As String = response.Content.ReadAsStringAsync().GetAwaiter().GetResult()
+            Dim res As String = Await response.Content.ReadAsStringAsync()
             If response.IsSuccessStatusCode Then
                 addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")
                 Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")
@@ -419,9 +418,9 @@ Public Class frmCompany
                 MyUrl = mySQLiteDatabase._LocalPath + "UpdateSubsidiaryLedgerSums"
             End If
             Dim myContent = New StringContent(contentString.ToString, Encoding.UTF8, "application/x-www-form-urlencoded")
-            Dim response As HttpResponseMessage = client.PostAsync(MyUrl, myContent).GetAwaiter().GetResult()
+            Dim response As HttpResponseMessage = Await client.PostAsync(MyUrl, myContent)
             '' Read response
-            Dim res As String = response.Content.ReadAsStringAsync().GetAwaiter().GetResult()
+            Dim res As String = Await response.Content.ReadAsStringAsync()
             If response.IsSuccessStatusCode Then
                 addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")
                 Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")

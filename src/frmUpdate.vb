@@ -65,6 +65,7 @@ Public Class frmUpdate
                                 Try
                                     Dim mystr() As String
                                     mystr = strdecoded.Split("|")
+                                    CheckedListBox1.Items.Clear()
                                     For i = 0 To mystr.Length - 1
                                         CheckedListBox1.Items.Add(mystr(i))
                                     Next
@@ -79,7 +80,9 @@ Public Class frmUpdate
                         addinlist(0, DateTime.Now.ToString.ToString + "->Error Received:" + WSResponseStr.message)
                         Log.Info("Info", DateTime.Now.ToString.ToString + "->Error Received:" + WSResponseStr.message)
                     End If
-
+                Else
+                    addinlist(0, DateTime.Now.ToString.ToString + "->Error Received:" + response.StatusCode.ToString())
+                    Log.Info("Info", DateTime.Now.ToString.ToString + "->Error Received:" + response.StatusCode.ToString())
                 End If
             Else
                 addinlist(0, DateTime.Now.ToString.ToString + "->Error Created:Company Name and VAT Number must not be empty!")
@@ -105,13 +108,18 @@ Public Class frmUpdate
             Dim con As SqlConnection = New SqlConnection(mySQLiteDatabase.AllMachineCompany(i).ConnectionString)
             Dim cmd As SqlCommand = New SqlCommand With {.CommandText = SQL, .CommandType = CommandType.Text, .Connection = con}
             cmd.Parameters.AddWithValue("@spname", spname)
+            Try
+                con.Open()
 
-            con.Open()
-
-            cmd.ExecuteNonQuery()
-            con.Close()
-            addinlist(0, DateTime.Now.ToString.ToString + "->SP:" + spname + " Deleted succesfully!")
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->SP:" + spname + " Deleted succesfully!")
+                cmd.ExecuteNonQuery()
+                con.Close()
+                addinlist(0, DateTime.Now.ToString.ToString + "->SP:" + spname + " Deleted succesfully!")
+                Log.Info("Info", DateTime.Now.ToString.ToString + "->SP:" + spname + " Deleted succesfully!")
+            Catch ex As Exception
+                con.Close()
+                addinlist(0, DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
+                Log.Info("Info", DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
+            End Try
             Counter += 1
         Next
     End Sub
@@ -160,9 +168,9 @@ Public Class frmUpdate
                         strdecoded = Cryptography.AES_Decrypt(strencoded)
                         Select Case Len(strdecoded)
                             Case > 5
-                                Try
-                                    For i = 0 To mySQLiteDatabase.AllMachineCompany.Count - 1
-                                        Dim con As SqlConnection = New SqlConnection(mySQLiteDatabase.AllMachineCompany(i).ConnectionString)
+                                For i = 0 To mySQLiteDatabase.AllMachineCompany.Count - 1
+                                    Dim con As SqlConnection = New SqlConnection(mySQLiteDatabase.AllMachineCompany(i).ConnectionString)
+                                    Try
                                         Dim cmd As SqlCommand = New SqlCommand With {.CommandText = strdecoded, .CommandType = CommandType.Text, .Connection = con}
 
                                         con.Open()
@@ -171,19 +179,22 @@ Public Class frmUpdate
                                         con.Close()
                                         addinlist(0, DateTime.Now.ToString.ToString + "->SP:" + SP + " Copied succesfully!")
                                         Log.Info("Info", DateTime.Now.ToString.ToString + "->SP:" + SP + " Copied succesfully!")
-                                    Next
 
-                                Catch ex As Exception
-                                    addinlist(0, DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
-                                    Log.Info("Info", DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
-                                End Try
+                                    Catch ex As Exception
+                                        con.Close()
+                                        addinlist(0, DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
+                                        Log.Info("Info", DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
+                                    End Try
+                                Next
                         End Select
 
                     Else
                         addinlist(0, DateTime.Now.ToString.ToString + "->Error Received:" + WSResponseStr.message)
                         Log.Info("Info", DateTime.Now.ToString.ToString + "->Error Received:" + WSResponseStr.message)
                     End If
-
+                Else
+                    addinlist(0, DateTime.Now.ToString.ToString + "->Error Received:" + response.StatusCode.ToString())
+                    Log.Info("Info", DateTime.Now.ToString.ToString + "->Error Received:" + response.StatusCode.ToString())
                 End If
             Else
                 addinlist(0, DateTime.Now.ToString.ToString + "->Error Created:Company Name and VAT Number must not be empty!")

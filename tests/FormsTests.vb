@@ -35,21 +35,27 @@ Public Class FormsTests
     End Sub
 
     ''' <summary>
-    ''' Job 7's Stop: a cancelled transfer runs no further stage.
+    ''' Job 7's Stop: Stop, clicked while a stage posts, lets that stage end and runs no further
+    ''' one. With "Ignore Mark" unticked, the last ref stays before the first voucher the server
+    ''' gave no Mark, so the next transfer receives it again.
     ''' </summary>
     <Fact>
-    Public Sub StoppedTransferRunsNoFurtherStage()
+    Public Sub StopEndsTheTransferAfterItsStageAndTheLastRefStaysBeforeAnUnmarkedVoucher()
         RunOnUi(Sub()
                     Dim form As Form1 = RegisteredProgram()
                     form.CreateCompanyToolStripMenuItem.PerformClick()
                     Dim transfer As frmCompany = OpenForm(Of frmCompany)()
                     Assert.Equal("Alpha Trading", transfer.Text)
-                    transfer.txtCompanyRef.Text = "5001"
-                    Dim token As New CancellationTokenSource()
-                    token.Cancel()
-                    transfer.startProgressBar(New Progress(Of Integer)(), token, "peldeRo_CustomerSP", "LastID:0|TaxID:|CustomerID:5001").Wait()
-                    Assert.Equal(0, transfer.myListBox.Items.Count)
-                    Assert.Equal("0", transfer.txtLastViD.Text)
+                    ' No customer ref: every voucher of the company, and 1003 has no customer.
+                    transfer.txtCompanyRef.Text = ""
+                    transfer.chkIgnoreAuth.Checked = False
+                    transfer.chkVouchers.Checked = True : transfer.chkSubs.Checked = True : transfer.chkTotals.Checked = True
+                    transfer.btnStart.PerformClick()
+                    transfer.btnStop.PerformClick()
+                    Assert.True(Settled(), "transfer ended")
+                    Assert.Contains("Received/Added.. 5 Vouchers (Correct:4/Not Correct:1)", ListText(transfer.myListBox))
+                    Assert.DoesNotContain("SubLeds", ListText(transfer.myListBox))
+                    Assert.Equal("1002", transfer.txtLastViD.Text)
                 End Sub)
     End Sub
 
@@ -79,6 +85,12 @@ Public Class FormsTests
                     Using state = JsonDocument.Parse(String.Join(vbLf, StubFileLines("sqlserver-state.json")))
                         Assert.True(state.RootElement.GetProperty("BetaDB").TryGetProperty("peldeRo_CustomerSums", Nothing))
                     End Using
+                    ' A company whose server can't be reached gets its error, and the other is
+                    ' still updated.
+                    Db(form).AllMachineCompany(0).ConnectionString = "Server=127.0.0.1,1;Database=AlphaDB;Connect Timeout=2;User Id=peldero;Password=stub;Encrypt=False"
+                    upd.btnUpdate.PerformClick()
+                    text = ListText(upd.myListBox)
+                    Assert.Equal({3, 3, 2}, {CountOf(text, "Deleted succesfully!"), CountOf(text, "Copied succesfully!"), CountOf(text, "->Error :")})
                     upd.Close()
                     Assert.True(Pump(Function() form.Visible))
                 End Sub)

@@ -21,6 +21,14 @@ Public Class RegisterTests
                         Assert.Equal(Serial & "|2|1", CStr(cmd.ExecuteScalar()))
                     End Using
                 End Sub)
+        ' A company whose connection string has no Connect Timeout part is stored too.
+        RunOnUi(Sub()
+                    Dim form As Form1 = StartProgram("00330-80000-00000-ZZ999")
+                    form.txtMachineID.Text = "0b7d3c44-5f1e-4a8a-8c2d-6e9f0a1b2c3d"
+                    form.btnSaveSettings.PerformClick()
+                    Assert.True(Pump(Function() form.Company0.Text = "Gamma Stores") AndAlso Settled(), "registered")
+                    Assert.Contains("Data Updated Succesfully", ListText(form.myListBox0))
+                End Sub)
     End Sub
 
     ''' <summary>

@@ -72,12 +72,20 @@ Public Class SyncTests
                     Sync(form)
                     Assert.Contains("peldeRo_SP Received/Added.. 5 Vouchers (Correct:5/Not Correct:0)", ListText(form.myListBox0))
                     Assert.Equal({"1005", "0"}, {form.txtLastIDV0.Text, form.txtLastIDNot0.Text})
+
+                    ' A setup hour that is not a number is logged at Timer1's tick, and Timer1 goes on.
+                    form.txtSetupDays.Text = "0123456" : form.txtSetupHourFrom.Text = "x"
+                    Harness.Invoke(form, "timer1_Tick", form.Timer1, EventArgs.Empty)
+                    Assert.True(Settled())
+                    Assert.True(form.Timer1.Enabled)
+                    Assert.Contains("-> ERROR: ", ListText(form.myListBox0))
                 End Sub)
     End Sub
 
     ''' <summary>
     ''' Job 5: a timer whose day and hour have come runs its command's SQL on the company's server
-    ''' and posts its procedure's result to the WS endpoint, once that day.
+    ''' and posts its procedure's result to the WS endpoint, once that day, and goes on polling for
+    ''' the next day.
     ''' </summary>
     <Fact>
     Public Sub TimerCommandRunsOnceAtItsHour()
@@ -101,14 +109,57 @@ Public Class SyncTests
                     Assert.True(Pump(Function() Received("DailyTotals").Count = before + 1, 20), "posted to the WS endpoint")
                     Assert.True(Pump(Function() ticks.Running = 0), "the run ended")
                     Assert.Equal(updatesBefore + 1, updates())
-                    Dim again As New Thread(tick) With {.IsBackground = True}
-                    again.Start()
-                    Pump(Function() Not again.IsAlive)
-                    ' The poll that this check started sleeps one second, then finds no day, and
-                    ' the next sleeps past the end of the run: nothing of this timer runs on.
-                    tp.tSetupDays = "" : tp.tInterval = LongestInterval
-                    Assert.True(Pump(Function() ticks.Running = 0))
+                    ' The timer polls each second and finds today's run.
+                    Pump(Function() False, 2.5)
                     Assert.Equal({before + 1, updatesBefore + 1}, {Received("DailyTotals").Count, updates()})
+                    ' On the next day no run of that day is recorded, and the timer runs again.
+                    Using con As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(Folder, "peldero_timers.db"))
+                        con.Open()
+                        Dim cmd = con.CreateCommand()
+                        cmd.CommandText = "DELETE FROM MachineTimers WHERE CommandScheduleID = 77"
+                        cmd.ExecuteNonQuery()
+                    End Using
+                    Assert.True(Pump(Function() Received("DailyTotals").Count = before + 2 AndAlso updates() = updatesBefore + 2, 20), "ran on the next day")
+                    ' The poll started after that run sleeps one second, then finds no day, and the
+                    ' next sleeps past the end of the run: nothing of this timer runs on.
+                    tp.tSetupDays = "" : tp.tInterval = LongestInterval
+                    Pump(Function() False, 2)
+                    Assert.Equal({before + 2, updatesBefore + 2}, {Received("DailyTotals").Count, updates()})
+                End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Job 5 with a timer for each company: each company's timer command runs on that company's
+    ''' database only.
+    ''' </summary>
+    <Fact>
+    Public Sub EachCompanysTimerRunsOnItsOwnDatabase()
+        RunOnUi(Sub()
+                    Dim form As Form1 = RegisteredProgram()
+                    ' The timers' runs are recorded in a folder of this test, so its timers find
+                    ' them until the end of the run.
+                    Dim timers As String = Path.Combine(StubWork, "timers-" & Guid.NewGuid().ToString("N"))
+                    Directory.CreateDirectory(timers)
+                    form.GetType().GetField("_DBFilePath", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, timers)
+                    Harness.Invoke(form, "CreateLocalTimers")
+                    Dim db As SQLiteDatabase = Harness.Db(form)
+                    Dim alpha As MachineCompanyCommand = db.AllMachineCompanyCommand.Single(Function(c) c.ExecID = 20)
+                    Dim beta As New MachineCompanyCommand With {.ExecID = 21, .MachineCompanyID = db.AllMachineCompany(1).MachineCompanyID, .Parameters = "", .WS = "", .ExecOrder = 5,
+                        .MachineCommandTimers = New List(Of MachineCommandTimer) From {New MachineCommandTimer With {.CommandScheduleID = 2, .ExecID = 21}}}
+                    db.AllMachineCompany(1).MachineCompanyCommands.Add(beta)
+                    db.AllMachineCompanyCommand.Add(beta)
+                    For Each command As MachineCompanyCommand In {alpha, beta}
+                        command.SP = ""
+                        command.ExecuteCommand = "UPDATE Sums SET Sent = 1 WHERE Sent = " & command.MachineCompanyID
+                        With command.MachineCommandTimers(0)
+                            .SetupDays = "0123456" : .SetupHourFrom = DateTime.Now.Hour : .Interval = 1
+                        End With
+                    Next
+                    Harness.Invoke(form, "SetTimers")
+                    Dim ran As Func(Of String, Long, Boolean) = Function(database, company) StubFileLines("batches-" & database & ".sql").Any(Function(l) l.Contains("WHERE Sent = " & company))
+                    Assert.True(Pump(Function() ran("AlphaDB", 11) AndAlso ran("BetaDB", 12), 20), "both timers ran")
+                    Pump(Function() False, 2)
+                    Assert.False(ran("AlphaDB", 12) OrElse ran("BetaDB", 11))
                 End Sub)
     End Sub
 End Class

@@ -60,12 +60,12 @@ Public Class frmUpdate
                         Log.Info("Info", DateTime.Now.ToString.ToString + "->Succesfully Received:" + SPName.Text)
                         strencoded = _clsLic.Base64Decode(WSResponseStr.results)
                         strdecoded = Cryptography.AES_Decrypt(strencoded)
+                        CheckedListBox1.Items.Clear()
                         Select Case Len(strdecoded)
                             Case > 5
                                 Try
                                     Dim mystr() As String
                                     mystr = strdecoded.Split("|")
-                                    CheckedListBox1.Items.Clear()
                                     For i = 0 To mystr.Length - 1
                                         CheckedListBox1.Items.Add(mystr(i))
                                     Next

@@ -97,7 +97,8 @@ Public Module Harness
     ''' <summary>
     ''' Runs body on the one UI thread of the test run (Windows Forms under Mono binds its
     ''' synchronization context to the first thread that uses it), waits until the program's
-    ''' Async Subs have ended, stops its hub connection and closes its forms; rethrows the failure.
+    ''' Async Subs have ended, stops its hub connection, timers and tray icon and closes its
+    ''' forms; rethrows the failure.
     ''' </summary>
     Public Sub RunOnUi(body As Action)
         If _ui Is Nothing Then
@@ -122,12 +123,19 @@ Public Module Harness
                       Catch ex As Exception
                           failure = ExceptionDispatchInfo.Capture(ex)
                       End Try
+                      ' The transfer and update windows go first: closing them shows the main window.
+                      For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x IsNot Form1).ToList()
+                          f.Dispose()
+                      Next
                       If Not Settled() AndAlso failure Is Nothing Then
                           failure = ExceptionDispatchInfo.Capture(New Exception("the program's work still runs after the test"))
                       End If
                       Dim program As Form1 = Field(Of Form1)(Global.PeldeRo.My.MyProject.Forms, "m_Form1")
                       Dim hub As clsSignalR = If(program Is Nothing, Nothing, Field(Of clsSignalR)(program, "_clsSingalR"))
                       If hub IsNot Nothing Then Field(Of Object)(hub, "_connection").Stop()
+                      ' The main window's timers and tray icon are not disposed with it: they would
+                      ' run its job and start-up again in a later test.
+                      If program IsNot Nothing Then Field(Of ComponentModel.IContainer)(program, "components").Dispose()
                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                           f.Dispose()
                       Next

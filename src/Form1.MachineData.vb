@@ -7,7 +7,6 @@ Imports System.Security.Cryptography
 Imports Newtonsoft.Json
 Imports System.IO
 Imports Microsoft.AspNet.SignalR.Client
-Imports PeldeRo.Form1.EXE_Settings
 
 Partial Public Class Form1
     Inherits Form

@@ -15,7 +15,6 @@ Imports Microsoft.Win32
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 
 Imports Microsoft.Data.Sqlite
-Imports Microsoft.Extensions.Logging
 Imports Microsoft.VisualBasic.Devices
 Imports System.ServiceProcess
 Imports System.Security.Cryptography

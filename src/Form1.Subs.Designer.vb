@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.Drawing.Printing
 Imports System.IO.Ports
-Imports System.Printing
 Imports Microsoft.AspNet.SignalR.Client
 Imports Newtonsoft.Json
 Partial Class Form1

@@ -10,7 +10,6 @@ Imports Microsoft.Data.Sqlite
 Imports Microsoft.Data.SqlClient
 Imports Newtonsoft
 Imports System.ServiceProcess
-Imports System.ComponentModel.Design.ObjectSelectorEditor
 Imports System.Security.Policy
 Imports System.Net.Http
 Imports System.Net.Http.Headers

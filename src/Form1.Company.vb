@@ -8,13 +8,13 @@ Partial Public Class Form1
 
         ' Searches nested controls; this line or the next throws unless a RichTextBox named
         ' txtYearID plus the id exists.
-        Dim rc = DirectCast(Me.Controls.Find("txtYearID" & mycompid.ToString, True).FirstOrDefault(), RichTextBox)
+        Dim rc = DirectCast(Me.Controls.Find("txtYearID" & mycompid, True).FirstOrDefault(), RichTextBox)
         lastsum = rc.Text
         ' mycompid must parse as an integer index into AllMachineCompany; that record's CompanyID
         ' is stored, while the log lines show the index.
         mySQLiteDatabase.AddSubSumsLocal(mySQLiteDatabase.AllMachineCompany(CInt(mycompid)).CompanyID, lastsum, "")
-        addinlist(mycompid.ToString, DateTime.Now.ToString & "->" & "Update Last for CompanyID:" & mycompid.ToString & "-> Last Sums:" & lastsum)
-        Log.Info("Info", DateTime.Now.ToString & "->" & "Update Last for CompanyID:" & mycompid.ToString & "-> Last Sums:" & lastsum)
+        addinlist(mycompid, DateTime.Now.ToString & "->" & "Update Last for CompanyID:" & mycompid & "-> Last Sums:" & lastsum)
+        Log.Info("Info", DateTime.Now.ToString & "->" & "Update Last for CompanyID:" & mycompid & "-> Last Sums:" & lastsum)
 
 
     End Sub

@@ -160,7 +160,7 @@ Partial Public Class Form1
             Catch ex As Exception
                 ' Any failure during lookup is logged, returns "" and leaves the checkbox and
                 ' timers as they were.
-                Log.Info("Info", DateTime.Now.ToString & "->Error Finding Machine:" & ex.Message.ToString)
+                Log.Info("Info", DateTime.Now.ToString & "->Error Finding Machine:" & ex.Message)
                 ret = ""
             End Try
 
@@ -202,8 +202,8 @@ Partial Public Class Form1
             End If
 
         Catch ex As Exception
-            Log.Error("Error", DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
-            addinlist(0, DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
+            Log.Error("Error", DateTime.Now.ToString + "-> ERROR: " + ex.Message)
+            addinlist(0, DateTime.Now.ToString + "-> ERROR: " + ex.Message)
             Timer1.Start()
         End Try
     End Sub
@@ -233,7 +233,7 @@ Partial Public Class Form1
                     LocalServer = mySQLiteDatabase._LocalPath & "hellopeldero"
 
                 End If
-                Dim content As StringContent = New StringContent(MachineData.ToString(), Encoding.UTF8, "application/x-www-form-urlencoded")
+                Dim content As StringContent = New StringContent(MachineData, Encoding.UTF8, "application/x-www-form-urlencoded")
                 Dim response As HttpResponseMessage = Await client.PostAsync(LocalServer, content)
 
                 Dim responseString As String = Await response.Content.ReadAsStringAsync()
@@ -258,8 +258,8 @@ Partial Public Class Form1
 
                 End If
             Catch ex As Exception
-                addinlist(i.ToString(), DateTime.Now.ToString & "->Machine for Company(" & compid & ") Error Connected:" & ex.Message.ToString)
-                Log.Info("Info", DateTime.Now.ToString & "->Machine for Company(" & compid & ") Error Connected:" & ex.Message.ToString)
+                addinlist(i.ToString(), DateTime.Now.ToString & "->Machine for Company(" & compid & ") Error Connected:" & ex.Message)
+                Log.Info("Info", DateTime.Now.ToString & "->Machine for Company(" & compid & ") Error Connected:" & ex.Message)
             End Try
 
 

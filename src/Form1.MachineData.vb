@@ -323,8 +323,8 @@ Partial Public Class Form1
                 End If
 
             Catch ex As Exception
-                addinlist(0, DateTime.Now.ToString() & "->" & "Error Connection to Internet Server:" & ex.Message.ToString())
-                Log.Info("Info", DateTime.Now.ToString() & "->" & "Error Connection to Internet Server:" & ex.Message.ToString())
+                addinlist(0, DateTime.Now.ToString() & "->" & "Error Connection to Internet Server:" & ex.Message)
+                Log.Info("Info", DateTime.Now.ToString() & "->" & "Error Connection to Internet Server:" & ex.Message)
             End Try
 
             ' These three run whether or not the download and store succeeded, because the inner
@@ -334,8 +334,8 @@ Partial Public Class Form1
             SetTimers()
             GetDatabasesAndTabs()
         Catch ex As Exception
-            addinlist(0, DateTime.Now.ToString() & "->" & "Error Connecting Internet Server to Get Machine Data:" & ex.Message.ToString())
-            Log.Info("Info", DateTime.Now.ToString() & "->" & "Error Connecting Internet Server to Get Machine Data:" & ex.Message.ToString())
+            addinlist(0, DateTime.Now.ToString() & "->" & "Error Connecting Internet Server to Get Machine Data:" & ex.Message)
+            Log.Info("Info", DateTime.Now.ToString() & "->" & "Error Connecting Internet Server to Get Machine Data:" & ex.Message)
         End Try
 
     End Sub
@@ -394,7 +394,7 @@ Partial Public Class Form1
 
             End If
         Catch ex As Exception
-            Log.Error("Error", DateTime.Now.ToString.ToString() + "-> ERROR:  SetTimers:" + ex.Message.ToString())
+            Log.Error("Error", DateTime.Now.ToString() + "-> ERROR:  SetTimers:" + ex.Message)
         End Try
 
 

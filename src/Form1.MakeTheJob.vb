@@ -33,8 +33,8 @@ Partial Public Class Form1
                 ' Every company is checked against the full command list. A command runs only for
                 ' the company whose MachineCompanyID it carries.
                 For i As Integer = 0 To mySQLiteDatabase.AllMachineCompany.Count - 1
-                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->Starting Job")
-                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->Starting Job")
+                    addinlist(i.ToString(), DateTime.Now.ToString() + "->Starting Job")
+                    Log.Info("Info", DateTime.Now.ToString() + "->Starting Job")
                     Dim CompID As Long = mySQLiteDatabase.AllMachineCompany(i).CompanyID
                     For j As Integer = 0 To mySQLiteDatabase.AllMachineCompanyCommand.Count - 1
                         ' Commands with FollowMasterTimer off are skipped and produce no log line.
@@ -70,8 +70,8 @@ Partial Public Class Form1
                                 ' configuration for this pair.
                                 Dim dsS As DataSet = Await mySQLiteDatabase.GetDataFromServer(i.ToString(), mySQLiteDatabase.AllMachineCompany(i).CompanyID, mySQLiteDatabase.AllMachineCompany(i).SiteID, mySQLiteDatabase.AllMachineCompany(i).ConnectionString, mySQLiteDatabase.AllMachineCompanyCommand(j).ExecuteCommand, mySQLiteDatabase.AllMachineCompanyCommand(j).SP, mySQLiteDatabase.AllMachineCompanyCommand(j).Parameters, sLastVoucherRef, sLastNotLocalVoucherRef, sLastSubVoucherRef, sLastSumVoucherRef, sLastCompanyRef)
                                 If dsS Is Nothing Then
-                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error Connection with SQL Server")
-                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error Connection with SQL Server")
+                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error Connection with SQL Server")
+                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error Connection with SQL Server")
                                     ' A Nothing result is treated as a failed SQL Server
                                     ' connection. It stops every remaining command and every
                                     ' remaining company, not just this one. The Finally block
@@ -90,8 +90,8 @@ Partial Public Class Form1
                                                 MessageSub.Append(dtS.Rows(k)(0).ToString())
                                             Next
                                         Else 'Server OK , No Data
-                                            addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " No Data")
-                                            Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " No Data")
+                                            addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " No Data")
+                                            Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " No Data")
                                             ' This skips the post and the "Finishing Process"
                                             ' summary, but "Finished Process" is still logged.
                                             GoTo FinishProcess
@@ -123,8 +123,8 @@ Partial Public Class Form1
                                 ' into the outer Catch, which ends the run for every company. An
                                 ' empty collection only skips this command.
                                 If ws.results.Count = 0 Then
-                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " No Data")
-                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " No Data")
+                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " No Data")
+                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " No Data")
                                     ' The local result parsed, but its results list is empty, so
                                     ' nothing is sent to the web service.
                                     GoTo FinishProcess
@@ -153,7 +153,7 @@ Partial Public Class Form1
                                 Dim httpClientHandler As New HttpClientHandler() With {
                                 .UseDefaultCredentials = True
                             }
-                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->Sending Data on Internet Server")
+                                Log.Info("Info", DateTime.Now.ToString() + "->Sending Data on Internet Server")
                                 ' A new client and handler are created for every command that
                                 ' posts. The 20-minute timeout applies to each request.
                                 Dim client As New HttpClient(httpClientHandler)
@@ -178,7 +178,7 @@ Partial Public Class Form1
                                                 url = mySQLiteDatabase._LocalPath & "UpdateVoucher"
                                             End If
                                             '-----------------------PostAsync
-                                            Dim content As New StringContent(Params.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                                            Dim content As New StringContent(Params, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                                             ' GetAwaiter().GetResult() blocks the calling thread
                                             ' until the reply arrives. That can take up to the
                                             ' 20-minute client timeout.
@@ -186,7 +186,7 @@ Partial Public Class Form1
                                             Dim strResult As String = response.Content.ReadAsStringAsync().GetAwaiter().GetResult()
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
-                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Received Succesfully from Internet Server")
+                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Received Succesfully from Internet Server")
                                                 ' The response body was already read into strResult
                                                 ' above. Reading it again returns the same buffered
                                                 ' text, and Res is what gets parsed.
@@ -199,7 +199,7 @@ Partial Public Class Form1
                                                 ' value, including a missing status, takes the error
                                                 ' branch and logs the service's message.
                                                 If wsV.status = "1" Then
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
                                                     Dim lData As New List(Of Voucher)
                                                     For k = 0 To wsV.results.Count - 1
                                                         lData.Add(wsV.results(k))
@@ -231,7 +231,7 @@ Partial Public Class Form1
                                                                 ' stored as local, in reply order. It feeds the
                                                                 ' "LastViD" part of the finishing message.
                                                                 LastVoucherRef = lData(k).VoucherRef
-                                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef(mark ignored):" + lData(k).VoucherRef + " added succefully")
+                                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef(mark ignored):" + lData(k).VoucherRef + " added succefully")
                                                             Else
                                                                 CountNotLocalVoucherRef += 1
                                                                 '-------------------NotLocal-----------------
@@ -241,29 +241,29 @@ Partial Public Class Form1
                                                                 ' finishing message.
                                                                 LastNotLocalVoucherRef = lData(k).VoucherRef
                                                                 '-------------------End NotLocal-----------------
-                                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef:" + lData(k).VoucherRef + " added to receive again later")
+                                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef:" + lData(k).VoucherRef + " added to receive again later")
                                                             End If
                                                         Else
                                                             CountVoucherRef += 1
                                                             mySQLiteDatabase.AddVoucherLocal(lData(k).CompanyID, lData(k).CustomerID, lData(k).VoucherID, lData(k).VoucherRef, lData(k).VoucherNo, lData(k).AddDate)
                                                             LastVoucherRef = lData(k).VoucherRef
-                                                            Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef(have mark):" + lData(k).VoucherRef + " added succefully")
+                                                            Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef(have mark):" + lData(k).VoucherRef + " added succefully")
                                                         End If
                                                     Next
                                                     ' The total is correct plus not correct. For
                                                     ' example, 10 vouchers with 7 marked give
                                                     ' "Received/Added.. 10 Vouchers (Correct:7/Not
                                                     ' Correct:3)".
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + (CountVoucherRef + CountNotLocalVoucherRef).ToString + " Vouchers (Correct:" + CountVoucherRef.ToString + "/Not Correct:" + CountNotLocalVoucherRef.ToString + ")")
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + (CountVoucherRef + CountNotLocalVoucherRef).ToString + " Vouchers (Correct:" + CountVoucherRef.ToString + "/Not Correct:" + CountNotLocalVoucherRef.ToString + ")")
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + (CountVoucherRef + CountNotLocalVoucherRef).ToString + " Vouchers (Correct:" + CountVoucherRef.ToString + "/Not Correct:" + CountNotLocalVoucherRef.ToString + ")")
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + (CountVoucherRef + CountNotLocalVoucherRef).ToString + " Vouchers (Correct:" + CountVoucherRef.ToString + "/Not Correct:" + CountNotLocalVoucherRef.ToString + ")")
 
                                                 Else
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Error:" + wsV.message)
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Error:" + wsV.message)
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Error:" + wsV.message)
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Error:" + wsV.message)
                                                 End If
                                             Else 'Error On Security
-                                                addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
-                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
+                                                addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
+                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
                                             End If
                                         End If
                                     ElseIf mySQLiteDatabase.AllMachineCompanyCommand(j).SP = "peldeRo_SPByLastDate" Then
@@ -277,19 +277,19 @@ Partial Public Class Form1
                                                 url = mySQLiteDatabase._LocalPath & "UpdateVoucher"
                                             End If
                                             '-----------------------PostAsync
-                                            Dim content As New StringContent(Params.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                                            Dim content As New StringContent(Params, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                                             Dim response As HttpResponseMessage = client.PostAsync(url, content).GetAwaiter().GetResult()
                                             Dim strResult As String = response.Content.ReadAsStringAsync().GetAwaiter().GetResult()
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
-                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Received Succesfully from Internet Server")
+                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Received Succesfully from Internet Server")
                                                 Dim Res As String = response.Content.ReadAsStringAsync.Result
                                                 Dim wsV As WSResponseVouchers = JsonSerializer.Deserialize(Of WSResponseVouchers)(Res, New JsonSerializerOptions With {
                                                      .PropertyNameCaseInsensitive = True
                                                  })
 
                                                 If wsV.status = "1" Then
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
                                                     Dim lData As New List(Of Voucher)
                                                     For k = 0 To wsV.results.Count - 1
                                                         lData.Add(wsV.results(k))
@@ -304,32 +304,32 @@ Partial Public Class Form1
                                                                 CountVoucherRef += 1
                                                                 mySQLiteDatabase.AddVoucherLocal(lData(k).CompanyID, lData(k).CustomerID, lData(k).VoucherID, lData(k).VoucherRef, lData(k).VoucherNo, lData(k).AddDate)
                                                                 LastVoucherRef = lData(k).VoucherRef
-                                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef(mark ignored):" + lData(k).VoucherRef + " added succefully")
+                                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef(mark ignored):" + lData(k).VoucherRef + " added succefully")
                                                             Else
                                                                 CountNotLocalVoucherRef += 1
                                                                 '-------------------NotLocal-----------------
                                                                 mySQLiteDatabase.AddVoucherNotLocal(lData(k).CompanyID, lData(k).CustomerID, lData(k).VoucherID, lData(k).VoucherRef, lData(k).VoucherNo, lData(k).AddDate)
                                                                 LastNotLocalVoucherRef = lData(k).VoucherRef
                                                                 '-------------------End NotLocal-----------------
-                                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef:" + lData(k).VoucherRef + " added to receive again later")
+                                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef:" + lData(k).VoucherRef + " added to receive again later")
                                                             End If
                                                         Else
                                                             CountVoucherRef += 1
                                                             mySQLiteDatabase.AddVoucherLocal(lData(k).CompanyID, lData(k).CustomerID, lData(k).VoucherID, lData(k).VoucherRef, lData(k).VoucherNo, lData(k).AddDate)
                                                             LastVoucherRef = lData(k).VoucherRef
-                                                            Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef(have mark):" + lData(k).VoucherRef + " added succefully")
+                                                            Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef(have mark):" + lData(k).VoucherRef + " added succefully")
                                                         End If
                                                     Next
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + (CountVoucherRef + CountNotLocalVoucherRef).ToString + " Vouchers (Correct:" + CountVoucherRef.ToString + "/Not Correct:" + CountNotLocalVoucherRef.ToString + ")")
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + (CountVoucherRef + CountNotLocalVoucherRef).ToString + " Vouchers (Correct:" + CountVoucherRef.ToString + "/Not Correct:" + CountNotLocalVoucherRef.ToString + ")")
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + (CountVoucherRef + CountNotLocalVoucherRef).ToString + " Vouchers (Correct:" + CountVoucherRef.ToString + "/Not Correct:" + CountNotLocalVoucherRef.ToString + ")")
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + (CountVoucherRef + CountNotLocalVoucherRef).ToString + " Vouchers (Correct:" + CountVoucherRef.ToString + "/Not Correct:" + CountNotLocalVoucherRef.ToString + ")")
 
                                                 Else
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Error:" + wsV.message)
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Error:" + wsV.message)
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Error:" + wsV.message)
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Error:" + wsV.message)
                                                 End If
                                             Else 'Error On Security
-                                                addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
-                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
+                                                addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
+                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Error On Security:" + response.StatusCode.ToString())
                                             End If
                                         End If
 
@@ -347,12 +347,12 @@ Partial Public Class Form1
                                                 url = mySQLiteDatabase._LocalPath & "UpdateSubsidiaryLedger"
                                             End If
                                             '-----------------------PostAsync
-                                            Dim content As New StringContent(Params.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                                            Dim content As New StringContent(Params, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                                             Dim response As HttpResponseMessage = client.PostAsync(url, content).GetAwaiter().GetResult()
                                             Dim strResult As String = response.Content.ReadAsStringAsync().GetAwaiter().GetResult()
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
-                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
+                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
                                                 Dim Res As String = response.Content.ReadAsStringAsync.Result
                                                 Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(Res, New JsonSerializerOptions With {
                                               .PropertyNameCaseInsensitive = True
@@ -360,7 +360,7 @@ Partial Public Class Form1
                                                 ' A status other than "1" is logged with the
                                                 ' service's message, and nothing is stored locally.
                                                 If wsV.status = "1" Then
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
 
                                                     Dim lData As New List(Of SubLeds)
                                                     For k = 0 To wsV.results.Count - 1
@@ -376,13 +376,13 @@ Partial Public Class Form1
                                                         ' returned is stored as local.
                                                         mySQLiteDatabase.AddSubLedsLocal(lData(k).CompanyID, lData(k).CustomerID, lData(k).VoucherID, lData(k).VoucherRef, lData(k).AddDate)
                                                         LastSubVoucherRef = lData(k).VoucherRef
-                                                        Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef:" + lData(k).VoucherRef + " added succefully")
+                                                        Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef:" + lData(k).VoucherRef + " added succefully")
                                                     Next
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
                                                 Else
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
                                                 End If
                                             End If
                                         End If
@@ -397,18 +397,18 @@ Partial Public Class Form1
                                                 url = mySQLiteDatabase._LocalPath & "UpdateSubsidiaryLedger"
                                             End If
                                             '-----------------------PostAsync
-                                            Dim content As New StringContent(Params.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                                            Dim content As New StringContent(Params, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                                             Dim response As HttpResponseMessage = client.PostAsync(url, content).GetAwaiter().GetResult()
                                             Dim strResult As String = response.Content.ReadAsStringAsync().GetAwaiter().GetResult()
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
-                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
+                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
                                                 Dim Res As String = response.Content.ReadAsStringAsync.Result
                                                 Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(Res, New JsonSerializerOptions With {
                                               .PropertyNameCaseInsensitive = True
                                           })
                                                 If wsV.status = "1" Then
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
 
                                                     Dim lData As New List(Of SubLeds)
                                                     For k = 0 To wsV.results.Count - 1
@@ -419,13 +419,13 @@ Partial Public Class Form1
                                                         CountVoucherRef += 1
                                                         mySQLiteDatabase.AddSubLedsLocal(lData(k).CompanyID, lData(k).CustomerID, lData(k).VoucherID, lData(k).VoucherRef, lData(k).AddDate)
                                                         LastSubVoucherRef = lData(k).VoucherRef
-                                                        Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef:" + lData(k).VoucherRef + " added succefully")
+                                                        Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef:" + lData(k).VoucherRef + " added succefully")
                                                     Next
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
                                                 Else
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
                                                 End If
                                             End If
                                         End If
@@ -444,7 +444,7 @@ Partial Public Class Form1
                                                 url = mySQLiteDatabase._LocalPath & "UpdateTransaction"
                                             End If
                                             '-----------------------PostAsync
-                                            Dim content As New StringContent(Params.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                                            Dim content As New StringContent(Params, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                                             Dim response As HttpResponseMessage = client.PostAsync(url, content).GetAwaiter().GetResult()
                                             ' The reads in this branch are awaited, while the
                                             ' other branches block on GetResult and Result. The
@@ -452,13 +452,13 @@ Partial Public Class Form1
                                             Dim strResult As String = Await response.Content.ReadAsStringAsync()
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
-                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
+                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
                                                 Dim Res As String = Await response.Content.ReadAsStringAsync()
                                                 Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(Res, New JsonSerializerOptions With {
                                               .PropertyNameCaseInsensitive = True
                                           })
                                                 If wsV.status = "1" Then
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
 
                                                     Dim lData As New List(Of SubLeds)
                                                     For k = 0 To wsV.results.Count - 1
@@ -469,13 +469,13 @@ Partial Public Class Form1
                                                         CountVoucherRef += 1
                                                         mySQLiteDatabase.AddSubLedsLocal(lData(k).CompanyID, lData(k).CustomerID, lData(k).VoucherID, lData(k).VoucherRef, lData(k).AddDate)
                                                         LastSubVoucherRef = lData(k).VoucherRef
-                                                        Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef:" + lData(k).VoucherRef + " added succefully")
+                                                        Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " VoucherRef:" + lData(k).VoucherRef + " added succefully")
                                                     Next
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. " + CountVoucherRef.ToString)
                                                 Else
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
                                                 End If
                                             End If
                                         End If
@@ -493,18 +493,18 @@ Partial Public Class Form1
                                                 url = mySQLiteDatabase._LocalPath & "UpdateSubsidiaryLedgerSums"
                                             End If
                                             '-----------------------PostAsync
-                                            Dim content As New StringContent(Params.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                                            Dim content As New StringContent(Params, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                                             Dim response As HttpResponseMessage = client.PostAsync(url, content).GetAwaiter().GetResult()
                                             Dim strResult As String = response.Content.ReadAsStringAsync().GetAwaiter().GetResult()
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
-                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->Data Received Succesfully from Internet Server")
+                                                Log.Info("Info", DateTime.Now.ToString() + "->Data Received Succesfully from Internet Server")
                                                 Dim Res As String = response.Content.ReadAsStringAsync.Result
                                                 Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(Res, New JsonSerializerOptions With {
                                               .PropertyNameCaseInsensitive = True
                                           })
                                                 If wsV.status = "1" Then
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->Sums Data Added Succesfully To Internet Server")
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->Sums Data Added Succesfully To Internet Server")
 
                                                     Dim lData As New List(Of SubLeds)
                                                     For k = 0 To wsV.results.Count - 1
@@ -520,13 +520,13 @@ Partial Public Class Form1
                                                         ' for sums, so no date is stored with them.
                                                         mySQLiteDatabase.AddSubSumsLocal(lData(k).CompanyID, lData(k).CustomerID, lData(k).VoucherRef)
                                                         LastSumVoucherRef = lData(k).VoucherRef
-                                                        Log.Info("Info", DateTime.Now.ToString().ToString() + "->Sums VoucherRef:" + lData(k).VoucherRef + " added succefully")
+                                                        Log.Info("Info", DateTime.Now.ToString() + "->Sums VoucherRef:" + lData(k).VoucherRef + " added succefully")
                                                     Next
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->Sums Received/Added.. " + CountSumVoucherRef.ToString)
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->Sums Received/Added.. " + CountSumVoucherRef.ToString)
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->Sums Received/Added.. " + CountSumVoucherRef.ToString)
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->Sums Received/Added.. " + CountSumVoucherRef.ToString)
                                                 Else
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->Sums Data Not Added Succesfully To Internet Server:" + wsV.message)
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->Sums Data Not Added Succesfully To Internet Server:" + wsV.message)
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->Sums Data Not Added Succesfully To Internet Server:" + wsV.message)
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->Sums Data Not Added Succesfully To Internet Server:" + wsV.message)
                                                 End If
                                             End If
                                         End If
@@ -542,19 +542,19 @@ Partial Public Class Form1
                                                 url = mySQLiteDatabase._LocalPath & "UpdateCompanies"
                                             End If
                                             '-----------------------PostAsync
-                                            Dim content As New StringContent(Params.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                                            Dim content As New StringContent(Params, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                                             Dim response As HttpResponseMessage = client.PostAsync(url, content).GetAwaiter().GetResult()
                                             Dim strResult As String = response.Content.ReadAsStringAsync().GetAwaiter().GetResult()
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
-                                                Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
+                                                Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
                                                 Dim Res As String = response.Content.ReadAsStringAsync.Result
                                                 Dim wsV As WSResponseCompanies = JsonSerializer.Deserialize(Of WSResponseCompanies)(Res, New JsonSerializerOptions With {
                                               .PropertyNameCaseInsensitive = True
                                           })
 
                                                 If wsV.status = "1" Then
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Added Succesfully To Internet Server")
 
                                                     Dim lData As New List(Of ReceivedConfirmedCompanies)
                                                     For k = 0 To wsV.results.Count - 1
@@ -572,14 +572,14 @@ Partial Public Class Form1
                                                         ' The date is logged in the fixed form yyyy-MM-dd
                                                         ' HH:mm:ss, so log lines read the same under any
                                                         ' regional setting.
-                                                        Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " CompanyRef:" + lData(k).CompanyRef + " LastDate:" + lData(k).AddDate.ToString("yyyy-MM-dd HH:mm:ss") + " added succefully")
+                                                        Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " CompanyRef:" + lData(k).CompanyRef + " LastDate:" + lData(k).AddDate.ToString("yyyy-MM-dd HH:mm:ss") + " added succefully")
                                                     Next
                                                     ' The count is not included in this message.
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. ")
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. ")
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. ")
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received/Added.. ")
                                                 Else
-                                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
+                                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Not Added Succesfully To Internet Server:" + wsV.message)
                                                 End If
                                             End If
                                         End If
@@ -603,14 +603,14 @@ Partial Public Class Form1
                                                     url = mySQLiteDatabase._LocalPath & URL_WS
                                                 End If
                                                 '-----------------------PostAsync
-                                                Dim content As New StringContent(Params.ToString(), System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                                                Dim content As New StringContent(Params, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                                                 ' The reply body is not parsed and nothing is stored
                                                 ' locally. A failing status code is not logged.
                                                 Dim response As HttpResponseMessage = client.PostAsync(url, content).GetAwaiter().GetResult()
                                                 Dim strResult As String = response.Content.ReadAsStringAsync().GetAwaiter().GetResult()
                                                 '-----------------------------------
                                                 If response.IsSuccessStatusCode Then
-                                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->" + URL_WS + " Data Received Succesfully from Internet Server")
+                                                    Log.Info("Info", DateTime.Now.ToString() + "->" + URL_WS + " Data Received Succesfully from Internet Server")
 
                                                 End If
                                             End If
@@ -623,14 +623,14 @@ Partial Public Class Form1
                                     ' and processing continues with the "Finishing Process" line
                                     ' and the next command. Rows already written before the
                                     ' failure stay written.
-                                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->Error Data Connection To Internet Server:" + ex.Message.ToString())
-                                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->Error Data Connection To Internet Server:" + ex.Message.ToString())
+                                    addinlist(i.ToString(), DateTime.Now.ToString() + "->Error Data Connection To Internet Server:" + ex.Message)
+                                    Log.Info("Info", DateTime.Now.ToString() + "->Error Data Connection To Internet Server:" + ex.Message)
                                 End Try
 
                                 ' The Last references stay empty unless this command stored at
                                 ' least one row. Only the non-empty ones are added, so a command
                                 ' that stored nothing shows just its procedure name.
-                                Dim msg3 As String = DateTime.Now.ToString().ToString() + "->Finishing Process :" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP
+                                Dim msg3 As String = DateTime.Now.ToString() + "->Finishing Process :" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP
                                 If LastVoucherRef <> "" Then
                                     msg3 = msg3 + "(LastViD:" + LastVoucherRef + ")"
                                 End If
@@ -650,21 +650,21 @@ Partial Public Class Form1
 ' MachineCompanyID belongs to another company, so "Finished Process" is logged for them under this
 ' company's index too.
 FinishProcess:
-                            Dim msg As String = DateTime.Now.ToString().ToString() + "->Finished Process :" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP
+                            Dim msg As String = DateTime.Now.ToString() + "->Finished Process :" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP
                             addinlist(i.ToString(), msg)
                             Log.Info("Info", msg)
                         End If
                     Next
-                    addinlist(i.ToString(), DateTime.Now.ToString().ToString() + "->Job Ends")
-                    Log.Info("Info", DateTime.Now.ToString().ToString() + "->Job Ends")
+                    addinlist(i.ToString(), DateTime.Now.ToString() + "->Job Ends")
+                    Log.Info("Info", DateTime.Now.ToString() + "->Job Ends")
                 Next
             End If
         Catch ex As Exception
             ' This catches everything outside the inner Try, including the SQL read, JSON parsing
             ' of the local result and the results check. It abandons all remaining commands and
             ' companies. The message always goes to list 0, whichever company was running.
-            addinlist(0, DateTime.Now.ToString().ToString() + "->Error On Job:" + ex.Message.ToString())
-            Log.Info("Info", DateTime.Now.ToString().ToString() + "->Error On Job:" + ex.Message.ToString())
+            addinlist(0, DateTime.Now.ToString() + "->Error On Job:" + ex.Message)
+            Log.Info("Info", DateTime.Now.ToString() + "->Error On Job:" + ex.Message)
         Finally
             ' This runs after a normal finish, after the Exit Function on a failed SQL connection,
             ' and after an outer error.

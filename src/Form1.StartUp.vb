@@ -81,7 +81,7 @@ Partial Public Class Form1
         Catch ex As Exception
             ' Failures are logged and swallowed, so the caller cannot tell whether the table
             ' was cleared.
-            Log.Error("Error", DateTime.Now.ToString.ToString() + "-> ERROR:  CreateLocalTimers:" + ex.Message.ToString())
+            Log.Error("Error", DateTime.Now.ToString() + "-> ERROR:  CreateLocalTimers:" + ex.Message)
             LocalTimersDBConnection?.Close()
         End Try
 

@@ -60,8 +60,8 @@ Partial Public Class Form1
 
 
         mySQLiteDatabase.AddVoucherLocal(mySQLiteDatabase.AllMachineCompany(mycompid).CompanyID, "0", "0", LastVoucherID, "", dtLastDate)
-        addinlist(mycompid.ToString(), DateTime.Now.ToString.ToString() & "->Update VoucherDB CompanyID:" & mycompid.ToString() & "-> Last VoucherID:" & LastVoucherID & " Date:" & dtLastDate)
-        Log.Info("Info", DateTime.Now.ToString.ToString() & "->Update VoucherDB CompanyID:" & mycompid.ToString() & "-> Last VoucherID:" & LastVoucherID & " Date:" & dtLastDate)
+        addinlist(mycompid, DateTime.Now.ToString() & "->Update VoucherDB CompanyID:" & mycompid & "-> Last VoucherID:" & LastVoucherID & " Date:" & dtLastDate)
+        Log.Info("Info", DateTime.Now.ToString() & "->Update VoucherDB CompanyID:" & mycompid & "-> Last VoucherID:" & LastVoucherID & " Date:" & dtLastDate)
 
     End Sub
 
@@ -79,8 +79,8 @@ Partial Public Class Form1
 
 
         mySQLiteDatabase.AddSubLedsLocal(mySQLiteDatabase.AllMachineCompany(mycompid).CompanyID, "0", "0", LastVoucherID, dtLastDate)
-        addinlist(mycompid.ToString(), DateTime.Now.ToString.ToString() & "->Update SubsDB CompanyID:" & mycompid.ToString() & "-> Last VoucherID:" & LastVoucherID & " Date:" & dtLastDate)
-        Log.Info("Info", DateTime.Now.ToString.ToString() & "->Update SubsDB CompanyID:" & mycompid.ToString() & "-> Last VoucherID:" & LastVoucherID & " Date:" & dtLastDate)
+        addinlist(mycompid, DateTime.Now.ToString() & "->Update SubsDB CompanyID:" & mycompid & "-> Last VoucherID:" & LastVoucherID & " Date:" & dtLastDate)
+        Log.Info("Info", DateTime.Now.ToString() & "->Update SubsDB CompanyID:" & mycompid & "-> Last VoucherID:" & LastVoucherID & " Date:" & dtLastDate)
 
     End Sub
 
@@ -98,8 +98,8 @@ Partial Public Class Form1
 
 
         mySQLiteDatabase.AddCompaniesLocal(mySQLiteDatabase.AllMachineCompany(mycompid).CompanyID, LastVoucherID, "", "", dtLastDate)
-        addinlist(mycompid.ToString(), DateTime.Now.ToString.ToString() & "->Update Companies CompanyID:" & mycompid.ToString() & "-> Last CompanyRef:" & LastVoucherID & " Date:" & dtLastDate)
-        Log.Info("Info", DateTime.Now.ToString.ToString() & "->Update Companies CompanyID:" & mycompid.ToString() & "-> Last CompanyRef:" & LastVoucherID & " Date:" & dtLastDate)
+        addinlist(mycompid, DateTime.Now.ToString() & "->Update Companies CompanyID:" & mycompid & "-> Last CompanyRef:" & LastVoucherID & " Date:" & dtLastDate)
+        Log.Info("Info", DateTime.Now.ToString() & "->Update Companies CompanyID:" & mycompid & "-> Last CompanyRef:" & LastVoucherID & " Date:" & dtLastDate)
 
     End Sub
 
@@ -107,8 +107,8 @@ Partial Public Class Form1
         ' Runs without confirmation; the list entry and log line are written only after the delete
         ' returns.
         mySQLiteDatabase.DeleteAllVoucherNotLocal(mySQLiteDatabase.AllMachineCompany(mycompid).CompanyID)
-        addinlist(mycompid.ToString(), DateTime.Now.ToString.ToString() & "->Delete Last for CompanyID:" & mycompid.ToString() & "-> Delete AllVoucherID")
-        Log.Info("Info", DateTime.Now.ToString.ToString() & "->Delete Last for CompanyID:" & mycompid.ToString() & "-> Delete AllVoucherID")
+        addinlist(mycompid, DateTime.Now.ToString() & "->Delete Last for CompanyID:" & mycompid & "-> Delete AllVoucherID")
+        Log.Info("Info", DateTime.Now.ToString() & "->Delete Last for CompanyID:" & mycompid & "-> Delete AllVoucherID")
 
     End Sub
 
@@ -118,8 +118,8 @@ Partial Public Class Form1
         Dim LastVoucherID = DirectCast(bb, RichTextBox).Text
 
         mySQLiteDatabase.AddVoucherNotLocal(mySQLiteDatabase.AllMachineCompany(mycompid).CompanyID, "0", "0", LastVoucherID, "", "")
-        addinlist(mycompid.ToString(), DateTime.Now.ToString.ToString() & "->Update VoucherNotLocalDB CompanyID:" & mycompid.ToString() & "-> VoucherID:" & LastVoucherID)
-        Log.Info("Info", DateTime.Now.ToString.ToString() & "->Update VoucherNotLocalDB CompanyID:" & mycompid.ToString() & "-> VoucherID:" & LastVoucherID)
+        addinlist(mycompid, DateTime.Now.ToString() & "->Update VoucherNotLocalDB CompanyID:" & mycompid & "-> VoucherID:" & LastVoucherID)
+        Log.Info("Info", DateTime.Now.ToString() & "->Update VoucherNotLocalDB CompanyID:" & mycompid & "-> VoucherID:" & LastVoucherID)
 
     End Sub
 

@@ -41,8 +41,8 @@ Partial Public Class Form1
             ' A Nothing result is reported as a failed SQL Server connection rather than as an
             ' empty result.
             If result Is Nothing Then
-                addinlist(cid.ToString(), DateTime.Now.ToString().ToString() & "->" & SP & " Error Connection with SQL Server")
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->" & SP & " Error Connection with SQL Server")
+                addinlist(cid.ToString(), DateTime.Now.ToString() & "->" & SP & " Error Connection with SQL Server")
+                Log.Info("Info", DateTime.Now.ToString() & "->" & SP & " Error Connection with SQL Server")
             Else
                 If Not (result.Tables.Count = 0) Then
                     Dim Table As DataTable = result.Tables(0)
@@ -53,8 +53,8 @@ Partial Public Class Form1
                             Res.Append(Table.Rows(i).Item(0).ToString())
                         Next
                     Else
-                        addinlist(cid.ToString(), DateTime.Now.ToString().ToString() & "->No Data for:" & SP)
-                        Log.Info("Info", DateTime.Now.ToString().ToString() & "->No Data for:" & SP)
+                        addinlist(cid.ToString(), DateTime.Now.ToString() & "->No Data for:" & SP)
+                        Log.Info("Info", DateTime.Now.ToString() & "->No Data for:" & SP)
                     End If
 
                     If (Res.Length > 0) Then
@@ -72,8 +72,8 @@ Partial Public Class Form1
                         ' throws here and ends up in the outer handler.
                         wsResp = JsonSerializer.Deserialize(Of WSResponse)(sResults, options)
                         If wsResp.results.Count = 0 Then
-                            addinlist(cid.ToString(), DateTime.Now.ToString().ToString() & "->No Data for:" & SP)
-                            Log.Info("Info", DateTime.Now.ToString().ToString() & "->No Data for:" & SP)
+                            addinlist(cid.ToString(), DateTime.Now.ToString() & "->No Data for:" & SP)
+                            Log.Info("Info", DateTime.Now.ToString() & "->No Data for:" & SP)
                         Else
 
                             Dim bres As String
@@ -124,7 +124,7 @@ Partial Public Class Form1
                                     Dim hanler = New HttpClientHandler
                                     ' Sends the Windows credentials of the user running the tool.
                                     hanler.UseDefaultCredentials = True
-                                    Log.Info("Info", DateTime.Now.ToString().ToString() & "->" & SP & " Sending Data on Internet Server")
+                                    Log.Info("Info", DateTime.Now.ToString() & "->" & SP & " Sending Data on Internet Server")
                                     Dim client As New HttpClient(hanler)
                                     ' When the timeout runs out, the post throws and the catch
                                     ' below logs it.
@@ -147,14 +147,14 @@ Partial Public Class Form1
                                         Dim jsonResponse = result0.Content.ReadAsStringAsync.GetAwaiter.GetResult()
                                         ' A non-success status is logged with the status code.
                                         If result0.IsSuccessStatusCode Then
-                                            Log.Info("Info", DateTime.Now.ToString().ToString() & "->" & SP & " Data Received Succesfully from Internet Server")
+                                            Log.Info("Info", DateTime.Now.ToString() & "->" & SP & " Data Received Succesfully from Internet Server")
                                         Else
-                                            addinlist(cid.ToString(), DateTime.Now.ToString().ToString() & "->" & SP & " Error Data Connection To Internet Server:" & result0.StatusCode.ToString())
-                                            Log.Info("Info", DateTime.Now.ToString().ToString() & "->" & SP & " Error Data Connection To Internet Server:" & result0.StatusCode.ToString())
+                                            addinlist(cid.ToString(), DateTime.Now.ToString() & "->" & SP & " Error Data Connection To Internet Server:" & result0.StatusCode.ToString())
+                                            Log.Info("Info", DateTime.Now.ToString() & "->" & SP & " Error Data Connection To Internet Server:" & result0.StatusCode.ToString())
                                         End If
                                     Catch ex As Exception
-                                        addinlist(cid.ToString(), DateTime.Now.ToString().ToString() & "->" & SP & " Error Data Connection To Internet Server:" & ex.Message.ToString())
-                                        Log.Info("Info", DateTime.Now.ToString().ToString() & "->" & SP & " Error Data Connection To Internet Server:" & ex.Message.ToString())
+                                        addinlist(cid.ToString(), DateTime.Now.ToString() & "->" & SP & " Error Data Connection To Internet Server:" & ex.Message)
+                                        Log.Info("Info", DateTime.Now.ToString() & "->" & SP & " Error Data Connection To Internet Server:" & ex.Message)
                                     End Try
 
                                 End If
@@ -169,15 +169,15 @@ Partial Public Class Form1
 
 
                 Else
-                    addinlist(cid.ToString(), DateTime.Now.ToString().ToString() & "->No Data for:" & SP)
-                    Log.Info("Info", DateTime.Now.ToString().ToString() & "->No Data for:" & SP)
+                    addinlist(cid.ToString(), DateTime.Now.ToString() & "->No Data for:" & SP)
+                    Log.Info("Info", DateTime.Now.ToString() & "->No Data for:" & SP)
                 End If
             End If
 
         Catch ex As Exception
             ' These errors go to list entry 0, not to the company's own entry.
-            addinlist(0, DateTime.Now.ToString().ToString() & "->Error On Timer Job:" & ex.Message.ToString())
-            Log.Info("Info", DateTime.Now.ToString().ToString() & "->Error On Timer Job:" & ex.Message.ToString())
+            addinlist(0, DateTime.Now.ToString() & "->Error On Timer Job:" & ex.Message)
+            Log.Info("Info", DateTime.Now.ToString() & "->Error On Timer Job:" & ex.Message)
         End Try
 
 
@@ -193,7 +193,7 @@ Partial Public Class Form1
         If Me.mySQLiteDatabase.AllMachineCompany.Count > 0 Then
             For i As Integer = 0 To Me.mySQLiteDatabase.AllMachineCompany.Count - 1
                 Dim LastSubSum As String = Await Me.mySQLiteDatabase.GetLastMasterID(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last SubSums for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last Sums:" & LastSubSum)
+                Log.Info("Info", DateTime.Now.ToString() & "->Getting Last SubSums for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last Sums:" & LastSubSum)
                 ' A missing ID is shown as "0".
                 If LastSubSum = "" Then LastSubSum = "0"
 
@@ -205,14 +205,14 @@ Partial Public Class Form1
                 textBox.Text = LastSubSum
 
                 Dim LastVoucherID As String = Await Me.mySQLiteDatabase.GetLastVoucherID(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last VoucherID for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last VoucherID:" & LastVoucherID)
+                Log.Info("Info", DateTime.Now.ToString() & "->Getting Last VoucherID for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last VoucherID:" & LastVoucherID)
                 If LastVoucherID = "" Then LastVoucherID = "0"
                 Dim controlV As Object = Me.Controls.Find("txtLastIDV" & i.ToString(), True).FirstOrDefault()
                 Dim textBoxV = DirectCast(controlV, RichTextBox)
                 textBoxV.Text = LastVoucherID
 
                 Dim LastVoucherDate As String = Await Me.mySQLiteDatabase.GetLastVoucherDate(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last Voucher Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last Voucher Date:" & LastVoucherDate)
+                Log.Info("Info", DateTime.Now.ToString() & "->Getting Last Voucher Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last Voucher Date:" & LastVoucherDate)
                 ' A missing date stays empty instead of becoming "0".
                 If LastVoucherDate = "" Then LastVoucherDate = ""
                 Dim controlDV As Object = Me.Controls.Find("txtLastDateV" & i.ToString(), True).FirstOrDefault()
@@ -220,14 +220,14 @@ Partial Public Class Form1
                 textBoxDV.Text = LastVoucherDate
 
                 Dim LastSubLedsID As String = Await Me.mySQLiteDatabase.GetLastSubLedsID(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last S ID for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last SubLedID:" & LastSubLedsID)
+                Log.Info("Info", DateTime.Now.ToString() & "->Getting Last S ID for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last SubLedID:" & LastSubLedsID)
                 If LastSubLedsID = "" Then LastSubLedsID = "0"
                 Dim controlS As Object = Me.Controls.Find("txtLastIDS" & i.ToString(), True).FirstOrDefault()
                 Dim textBoxS = DirectCast(controlS, RichTextBox)
                 textBoxS.Text = LastSubLedsID
 
                 Dim LastSubLedsDate As String = Await Me.mySQLiteDatabase.GetLastSubLedsDate(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last Subs Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last Subs Date:" & LastSubLedsDate)
+                Log.Info("Info", DateTime.Now.ToString() & "->Getting Last Subs Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last Subs Date:" & LastSubLedsDate)
                 If LastSubLedsDate = "" Then LastSubLedsDate = ""
                 Dim controlSD As Object = Me.Controls.Find("txtLastDateS" & i.ToString(), True).FirstOrDefault()
                 Dim textBoxSD = DirectCast(controlSD, RichTextBox)
@@ -235,7 +235,7 @@ Partial Public Class Form1
 
 
                 Dim LastCompaniesID As String = Await Me.mySQLiteDatabase.GetLastCompaniesID(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last CompanyRef for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last CompanyRef:" & LastCompaniesID)
+                Log.Info("Info", DateTime.Now.ToString() & "->Getting Last CompanyRef for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last CompanyRef:" & LastCompaniesID)
                 If LastCompaniesID = "" Then LastCompaniesID = "0"
                 Dim controlC As Object = Me.Controls.Find("txtLastIDC" & i.ToString(), True).FirstOrDefault()
                 Dim textBoxC = DirectCast(controlC, RichTextBox)
@@ -243,14 +243,14 @@ Partial Public Class Form1
 
 
                 Dim LastCompaniesDate As String = Await Me.mySQLiteDatabase.GetLastCompaniesDate(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last Company Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last Company Date:" & LastCompaniesDate)
+                Log.Info("Info", DateTime.Now.ToString() & "->Getting Last Company Date for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last Company Date:" & LastCompaniesDate)
                 If LastCompaniesDate = "" Then LastCompaniesDate = ""
                 Dim controlDC As Object = Me.Controls.Find("txtLastDateC" & i.ToString(), True).FirstOrDefault()
                 Dim textBoxDC = DirectCast(controlDC, RichTextBox)
                 textBoxDC.Text = LastCompaniesDate
 
                 Dim LastAllVoucherID As String = Await Me.mySQLiteDatabase.GetAllVouchersID(Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID)
-                Log.Info("Info", DateTime.Now.ToString().ToString() & "->Getting Last VouchersNot for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last AllVoucherID:" & LastAllVoucherID)
+                Log.Info("Info", DateTime.Now.ToString() & "->Getting Last VouchersNot for CompanyID:" & Me.mySQLiteDatabase.AllMachineCompany.Item(i).CompanyID.ToString() & "-> Last AllVoucherID:" & LastAllVoucherID)
                 If LastAllVoucherID = "" Then LastAllVoucherID = "0"
                 Dim controlAllv As Object = Me.Controls.Find("txtLastIDNot" & i.ToString(), True).FirstOrDefault()
                 Dim textBoxAllv = DirectCast(controlAllv, RichTextBox)

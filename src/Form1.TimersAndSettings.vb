@@ -127,8 +127,8 @@ Partial Public Class Form1
 
         Catch ex As Exception
 
-            addinlist("0", DateTime.Now.ToString.ToString + "->Error (tmr_Tick):" + ex.Message.ToString)
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->Error (tmr_Tick):" + ex.Message.ToString)
+            addinlist("0", DateTime.Now.ToString + "->Error (tmr_Tick):" + ex.Message)
+            Log.Info("Info", DateTime.Now.ToString + "->Error (tmr_Tick):" + ex.Message)
 
             ' A failed check is logged and retried after another full interval.
             tmrThread = New Threading.Thread(AddressOf tmr_Tick) With {.IsBackground = True}
@@ -149,8 +149,8 @@ Partial Public Class Form1
             Await MakeTheJob()
             Application.DoEvents()
         Catch ex As Exception
-            Log.Error("Error", DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
-            addinlist(0, DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
+            Log.Error("Error", DateTime.Now.ToString + "-> ERROR: " + ex.Message)
+            addinlist(0, DateTime.Now.ToString + "-> ERROR: " + ex.Message)
         End Try
 
     End Sub
@@ -188,26 +188,26 @@ Partial Public Class Form1
                 ' An empty stored serial means the machine has not been registered locally, so the
                 ' entered serial is saved as its own.
                 If (mySQLiteDatabase.AllMachines.SerialNo = "") Then
-                    addinlist(0, DateTime.Now.ToString.ToString + "->Machine Data Start To Update Locally")
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->Machine Data Start To Update Locally")
+                    addinlist(0, DateTime.Now.ToString + "->Machine Data Start To Update Locally")
+                    Log.Info("Info", DateTime.Now.ToString + "->Machine Data Start To Update Locally")
 
                     Dim myResult = Await mySQLiteDatabase.UpdateMachineSerial(myMid, txtSerialNo.Text)
                     If (myResult = True) Then
-                        addinlist(0, DateTime.Now.ToString.ToString + "->Machine Data Updated Locally Succesfully")
-                        Log.Info("Info", DateTime.Now.ToString.ToString + "->Machine Data Updated Locally Succesfully")
+                        addinlist(0, DateTime.Now.ToString + "->Machine Data Updated Locally Succesfully")
+                        Log.Info("Info", DateTime.Now.ToString + "->Machine Data Updated Locally Succesfully")
                         chkEnable.Enabled = True
                         chkEnable.Checked = True
 
                         GetMachineDataAndStore(myMid)
                         SetTimers()
                     Else
-                        Log.Info("Info", DateTime.Now.ToString.ToString + "->Machine Data Updated Locally Not Succesfully")
+                        Log.Info("Info", DateTime.Now.ToString + "->Machine Data Updated Locally Not Succesfully")
                         chkEnable.Enabled = False
                         chkEnable.Checked = False
                     End If
                 ElseIf (txtSerialNo.Text <> mySQLiteDatabase.AllMachines.SerialNo) Then
-                    addinlist(0, DateTime.Now.ToString.ToString + "->Machine Serial Not Match with Server Serial. Please Contact your Administrator")
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->Machine Serial Not Match with Server Serial. Please Contact your Administrator")
+                    addinlist(0, DateTime.Now.ToString + "->Machine Serial Not Match with Server Serial. Please Contact your Administrator")
+                    Log.Info("Info", DateTime.Now.ToString + "->Machine Serial Not Match with Server Serial. Please Contact your Administrator")
                     MessageBox.Show("The Serial Number do not match with the Machine Serial Number. Please contact your administrator!")
                     chkEnable.Enabled = False
                     chkEnable.Checked = False
@@ -215,8 +215,8 @@ Partial Public Class Form1
                 Else
                     chkEnable.Enabled = True
                     chkEnable.Checked = True
-                    addinlist(0, DateTime.Now.ToString.ToString + "->Starting Job Timer")
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->Starting Job Timer")
+                    addinlist(0, DateTime.Now.ToString + "->Starting Job Timer")
+                    Log.Info("Info", DateTime.Now.ToString + "->Starting Job Timer")
 
                     GetMachineDataAndStore(myMid)
 
@@ -230,8 +230,8 @@ Partial Public Class Form1
             End If
 
         Catch ex As Exception
-            Log.Error("Error", DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
-            addinlist(0, DateTime.Now.ToString.ToString + "-> ERROR: " + ex.Message.ToString)
+            Log.Error("Error", DateTime.Now.ToString + "-> ERROR: " + ex.Message)
+            addinlist(0, DateTime.Now.ToString + "-> ERROR: " + ex.Message)
         End Try
 
     End Sub
@@ -244,8 +244,8 @@ Partial Public Class Form1
 
         ' Each local database is created only when its file is missing, so existing data is kept.
         If Not (File.Exists(myPath)) Then
-            addinlist(0, DateTime.Now.ToString.ToString + "->Creating Machine DB")
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->Creating Machine DB")
+            addinlist(0, DateTime.Now.ToString + "->Creating Machine DB")
+            Log.Info("Info", DateTime.Now.ToString + "->Creating Machine DB")
             mySQLiteDatabase.FirstTimeConnectionMachine(_DBFilePath, _DeamonFileName)
         End If
 
@@ -253,8 +253,8 @@ Partial Public Class Form1
         myPath2 = Path.Combine(_DBFilePath, _DBFileName)
 
         If Not (File.Exists(myPath2)) Then
-            addinlist(0, DateTime.Now.ToString.ToString + "->Creating Data DB")
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->Creating Data DB")
+            addinlist(0, DateTime.Now.ToString + "->Creating Data DB")
+            Log.Info("Info", DateTime.Now.ToString + "->Creating Data DB")
             mySQLiteDatabase.FirstTimeConnectionData(_DBFilePath, _DBFileName)
         End If
 
@@ -263,8 +263,8 @@ Partial Public Class Form1
 
         ' An update file, when present, is applied to the data database on every start.
         If (File.Exists(myPath3)) Then
-            addinlist(0, DateTime.Now.ToString.ToString + "->Updating Data DB")
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->Updating Data DB")
+            addinlist(0, DateTime.Now.ToString + "->Updating Data DB")
+            Log.Info("Info", DateTime.Now.ToString + "->Updating Data DB")
             mySQLiteDatabase.UpdateDatabase(_DBFilePath, _DBFileName, _DBUpdateFileName)
         End If
 
@@ -281,8 +281,8 @@ Partial Public Class Form1
                 GetDatabasesAndTabs()
 
                 GetLastIDs()
-                addinlist(0, DateTime.Now.ToString.ToString + "->Starting Job Timer")
-                Log.Info("Info", DateTime.Now.ToString.ToString + "->Starting Job Timer")
+                addinlist(0, DateTime.Now.ToString + "->Starting Job Timer")
+                Log.Info("Info", DateTime.Now.ToString + "->Starting Job Timer")
                 Timer1.Start()
 
             End If

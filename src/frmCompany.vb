@@ -55,8 +55,8 @@ Public Class frmCompany
             Next
         End If
 
-        addinlist(cid, DateTime.Now.ToString.ToString + "->" + "Getting Data from local SQL Server")
-        Log.Info("Info", DateTime.Now.ToString.ToString + "->>Getting Data from local SQL Server")
+        addinlist(cid, DateTime.Now.ToString + "->" + "Getting Data from local SQL Server")
+        Log.Info("Info", DateTime.Now.ToString + "->>Getting Data from local SQL Server")
         jsonAsstring = ""
 
         Dim SQLNETConnection As New SqlConnection(ConnetionString)
@@ -118,14 +118,14 @@ Public Class frmCompany
             Dim mySQLDataSet As New DataSet
             SQLNETDataAdaptor.Fill(mySQLDataSet)
             SQLNETConnection.Close()
-            addinlist(cid, DateTime.Now.ToString.ToString + "->" + "Data Received from local SQL Server")
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Data Received from local SQL Server" + ":" + "SP(" + SP + ")" + "(" + jsonAsstring + ")")
+            addinlist(cid, DateTime.Now.ToString + "->" + "Data Received from local SQL Server")
+            Log.Info("Info", DateTime.Now.ToString + "->" + "Data Received from local SQL Server" + ":" + "SP(" + SP + ")" + "(" + jsonAsstring + ")")
             Return mySQLDataSet
 
         Catch ex As Exception
-            addinlist(cid, DateTime.Now.ToString.ToString + "->" + "Error Data Receiving from local SQL Server:" + ex.Message.ToString)
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Error Data Receiving from local SQL Server:" + ex.Message.ToString)
-            MessageBox.Show(ex.Message.ToString)
+            addinlist(cid, DateTime.Now.ToString + "->" + "Error Data Receiving from local SQL Server:" + ex.Message)
+            Log.Info("Info", DateTime.Now.ToString + "->" + "Error Data Receiving from local SQL Server:" + ex.Message)
+            MessageBox.Show(ex.Message)
             SQLNETConnection.Close()
             ' Any failure here returns Nothing, and callers must check for it. The message box
             ' appears on top of the list entry.
@@ -202,7 +202,7 @@ Public Class frmCompany
                     ' CInt throws if the year box does not hold a whole number. BeforeYear is one
                     ' less than the entered year. LastID is always 0, so totals are always sent
                     ' from the start.
-                    Params = "BeforeYear:" + CStr(CInt(txtYear.Text) - 1).ToString + "|LastID:0" + "|TaxID:" + txtTaxID.Text + "|CustomerID:" + txtCompanyRef.Text
+                    Params = "BeforeYear:" + CStr(CInt(txtYear.Text) - 1) + "|LastID:0" + "|TaxID:" + txtTaxID.Text + "|CustomerID:" + txtCompanyRef.Text
                     Await startProgressBar(myProgress, myToken, SP, Params)
                 Else
                     Counter = Counter + 20
@@ -237,8 +237,8 @@ Public Class frmCompany
         Dim jsonAsstring As New StringBuilder
         Dim SQLDataSet As DataSet = GetDataFromServer(CompanyNo.ToString, CStr(mySQLiteDatabase.AllMachineCompany(CompanyNo).CompanyID), mySQLiteDatabase.AllMachineCompany(CompanyNo).ConnectionString, "", mySP, myParams)
         If SQLDataSet Is Nothing Then
-            addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Error Connection with SQL Server")
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Error Connection with SQL Server")
+            addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Error Connection with SQL Server")
+            Log.Info("Info", DateTime.Now.ToString + "->" + "Error Connection with SQL Server")
             Return
         End If
         Dim SQLDataTable As DataTable = SQLDataSet.Tables(0)
@@ -249,8 +249,8 @@ Public Class frmCompany
                 jsonAsstring.Append(SQLDataTable.Rows(index)(0).ToString)
             Next
         Else
-            addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "No Data for:" + mySP)
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "No Data for:" + mySP)
+            addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "No Data for:" + mySP)
+            Log.Info("Info", DateTime.Now.ToString + "->" + "No Data for:" + mySP)
             Counter = Counter + 20
             myProgress.Report(Counter)
             Return
@@ -265,8 +265,8 @@ Public Class frmCompany
         )
         ' Treated the same as an empty table: 20 is added so the stage still totals 30.
         If myWSResponseData.results.Count = 0 Then
-            addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "No Data for:" + mySP)
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "No Data for:" + mySP)
+            addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "No Data for:" + mySP)
+            Log.Info("Info", DateTime.Now.ToString + "->" + "No Data for:" + mySP)
             Counter = Counter + 20
             myProgress.Report(Counter)
             Return
@@ -285,8 +285,8 @@ Public Class frmCompany
         Dim clientHandler As New HttpClientHandler()
         clientHandler.UseDefaultCredentials = True
         Dim client As HttpClient
-        addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Sending Data on Internet Server")
-        Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Sending Data on Internet Server")
+        addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Sending Data on Internet Server")
+        Log.Info("Info", DateTime.Now.ToString + "->" + "Sending Data on Internet Server")
         client = New HttpClient(clientHandler)
         ' Each post may wait up to 20 minutes.
         client.Timeout = TimeSpan.FromMinutes(20)
@@ -301,14 +301,14 @@ Public Class frmCompany
             Else
                 MyUrl = mySQLiteDatabase._LocalPath + "UpdateVoucher"
             End If
-            Dim myContent = New StringContent(contentString.ToString, Encoding.UTF8, "application/x-www-form-urlencoded")
+            Dim myContent = New StringContent(contentString, Encoding.UTF8, "application/x-www-form-urlencoded")
             ' Awaiting the post keeps the form responsive until the response arrives.
             Dim response As HttpResponseMessage = Await client.PostAsync(MyUrl, myContent)
             '' Read response
             Dim res As String = Await response.Content.ReadAsStringAsync()
             If response.IsSuccessStatusCode Then
-                addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")
-                Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")
+                addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
+                Log.Info("Info", DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
                 Dim organisationMarkCode As String = response.Content.ReadAsStringAsync().Result
 
                 Dim myWSResponseVouhers = JsonSerializer.Deserialize(Of WSResponseVouchers)(organisationMarkCode, New JsonSerializerOptions With {
@@ -317,8 +317,8 @@ Public Class frmCompany
                 ' The service reports success with status "1". Any other value only logs its
                 ' message.
                 If myWSResponseVouhers.status = "1" Then
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Data Added Succesfully To Internet Server")
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Data Added Succesfully To Internet Server")
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Data Added Succesfully To Internet Server")
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "Data Added Succesfully To Internet Server")
                     Dim myVouchers As New List(Of Voucher)
                     For v As Integer = 0 To myWSResponseVouhers.results.Count - 1
                         myVouchers.Add(myWSResponseVouhers.results(v))
@@ -334,28 +334,28 @@ Public Class frmCompany
                                 ' to receive again, so the box ends before it. The next run sends
                                 ' it as LastID.
                                 If trackCountTotalVouchersNotCorrect = 0 Then txtLastViD.Text = myVouchers(V).VoucherRef
-                                addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "VoucherRef(mark ignored):" + myVouchers(V).VoucherRef + " added succefully")
-                                Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "VoucherRef(mark ignored):" + myVouchers(V).VoucherRef + " added succefully")
+                                addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "VoucherRef(mark ignored):" + myVouchers(V).VoucherRef + " added succefully")
+                                Log.Info("Info", DateTime.Now.ToString + "->" + "VoucherRef(mark ignored):" + myVouchers(V).VoucherRef + " added succefully")
                             Else
                                 trackCountTotalVouchersNotCorrect = trackCountTotalVouchersNotCorrect + 1
-                                addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "VoucherRef(with mark):" + myVouchers(V).VoucherRef + " added to receive again later")
-                                Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "VoucherRef:" + myVouchers(V).VoucherRef + " added to receive again later")
+                                addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "VoucherRef(with mark):" + myVouchers(V).VoucherRef + " added to receive again later")
+                                Log.Info("Info", DateTime.Now.ToString + "->" + "VoucherRef:" + myVouchers(V).VoucherRef + " added to receive again later")
 
                             End If
                         Else
                             trackCountTotalVouchersCorrect = trackCountTotalVouchersCorrect + 1
                             If trackCountTotalVouchersNotCorrect = 0 Then txtLastViD.Text = myVouchers(V).VoucherRef
-                            addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "VoucherRef(have mark):" + myVouchers(V).VoucherRef + " added succefully")
-                            Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "VoucherRef(have mark):" + myVouchers(V).VoucherRef + " added succefully")
+                            addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "VoucherRef(have mark):" + myVouchers(V).VoucherRef + " added succefully")
+                            Log.Info("Info", DateTime.Now.ToString + "->" + "VoucherRef(have mark):" + myVouchers(V).VoucherRef + " added succefully")
 
                         End If
                     Next
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Received/Added.. " + trackCountTotalVouchers.ToString + " Vouchers (" + "Correct:" + trackCountTotalVouchersCorrect.ToString + "/Not Correct:" + trackCountTotalVouchersNotCorrect.ToString + ")")
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Received/Added.. " + trackCountTotalVouchers.ToString + " Vouchers (" + "Correct:" + trackCountTotalVouchersCorrect.ToString + "/Not Correct:" + trackCountTotalVouchersNotCorrect.ToString + ")")
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Received/Added.. " + trackCountTotalVouchers.ToString + " Vouchers (" + "Correct:" + trackCountTotalVouchersCorrect.ToString + "/Not Correct:" + trackCountTotalVouchersNotCorrect.ToString + ")")
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "Received/Added.. " + trackCountTotalVouchers.ToString + " Vouchers (" + "Correct:" + trackCountTotalVouchersCorrect.ToString + "/Not Correct:" + trackCountTotalVouchersNotCorrect.ToString + ")")
 
                 Else
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Data Error:" + myWSResponseVouhers.message)
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Data Error:" + myWSResponseVouhers.message)
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Data Error:" + myWSResponseVouhers.message)
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "Data Error:" + myWSResponseVouhers.message)
                 End If
             End If
             Counter = Counter + 10
@@ -370,21 +370,21 @@ Public Class frmCompany
             Else
                 MyUrl = mySQLiteDatabase._LocalPath + "UpdateSubsidiaryLedger"
             End If
-            Dim myContent = New StringContent(contentString.ToString, Encoding.UTF8, "application/x-www-form-urlencoded")
+            Dim myContent = New StringContent(contentString, Encoding.UTF8, "application/x-www-form-urlencoded")
             Dim response As HttpResponseMessage = Await client.PostAsync(MyUrl, myContent)
             '' Read response
             Dim res As String = Await response.Content.ReadAsStringAsync()
             If response.IsSuccessStatusCode Then
-                addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")
-                Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")
+                addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
+                Log.Info("Info", DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
                 Dim organisationMarkCode As String = response.Content.ReadAsStringAsync().Result
 
                 Dim myWSResponseVouhers = JsonSerializer.Deserialize(Of WSResponseSubLeds)(organisationMarkCode, New JsonSerializerOptions With {
                         .PropertyNameCaseInsensitive = True}
                                      )
                 If myWSResponseVouhers.status = "1" Then
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "SubLeds Data Added Succesfully To Internet Server")
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "SubLeds Data Added Succesfully To Internet Server")
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "SubLeds Data Added Succesfully To Internet Server")
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "SubLeds Data Added Succesfully To Internet Server")
                     Dim myVouchers As New List(Of SubLeds)
                     For v As Integer = 0 To myWSResponseVouhers.results.Count - 1
                         myVouchers.Add(myWSResponseVouhers.results(v))
@@ -395,15 +395,15 @@ Public Class frmCompany
                         ' txtLastSiD ends on the last returned VoucherRef and becomes LastID for
                         ' the next subs run.
                         txtLastSiD.Text = myVouchers(V).VoucherRef
-                        addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "SubLeds VoucherRef:" + myVouchers(V).VoucherRef + " added succefully")
-                        Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "SubLeds VoucherRef:" + myVouchers(V).VoucherRef + " added succefully")
+                        addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "SubLeds VoucherRef:" + myVouchers(V).VoucherRef + " added succefully")
+                        Log.Info("Info", DateTime.Now.ToString + "->" + "SubLeds VoucherRef:" + myVouchers(V).VoucherRef + " added succefully")
                     Next
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "SubLeds Received/Added.. " + trackCountTotalSubLeds.ToString)
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "SubLeds Received/Added.. " + trackCountTotalSubLeds.ToString)
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "SubLeds Received/Added.. " + trackCountTotalSubLeds.ToString)
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "SubLeds Received/Added.. " + trackCountTotalSubLeds.ToString)
 
                 Else
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "SubLeds Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "SubLeds Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "SubLeds Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "SubLeds Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
                 End If
             End If
             Counter = Counter + 10
@@ -417,13 +417,13 @@ Public Class frmCompany
             Else
                 MyUrl = mySQLiteDatabase._LocalPath + "UpdateSubsidiaryLedgerSums"
             End If
-            Dim myContent = New StringContent(contentString.ToString, Encoding.UTF8, "application/x-www-form-urlencoded")
+            Dim myContent = New StringContent(contentString, Encoding.UTF8, "application/x-www-form-urlencoded")
             Dim response As HttpResponseMessage = Await client.PostAsync(MyUrl, myContent)
             '' Read response
             Dim res As String = Await response.Content.ReadAsStringAsync()
             If response.IsSuccessStatusCode Then
-                addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")
-                Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Data Received Succesfully from Internet Server")
+                addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
+                Log.Info("Info", DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
                 Dim organisationMarkCode As String = response.Content.ReadAsStringAsync().Result
 
                 ' Sums replies are parsed with the same shape as subs replies. No last-ID box is
@@ -432,8 +432,8 @@ Public Class frmCompany
                         .PropertyNameCaseInsensitive = True}
                                      )
                 If myWSResponseVouhers.status = "1" Then
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Sums Data Added Succesfully To Internet Server")
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Sums Data Added Succesfully To Internet Server")
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Sums Data Added Succesfully To Internet Server")
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "Sums Data Added Succesfully To Internet Server")
                     Dim myVouchers As New List(Of SubLeds)
                     For v As Integer = 0 To myWSResponseVouhers.results.Count - 1
                         myVouchers.Add(myWSResponseVouhers.results(v))
@@ -441,15 +441,15 @@ Public Class frmCompany
                     trackCountTotalSums = myVouchers.Count
                     For V = 0 To myVouchers.Count - 1
                         trackCountTotalSumsCorrect = trackCountTotalSumsCorrect + 1
-                        addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Sums VoucherRef:" + myVouchers(V).VoucherRef + " added succefully")
-                        Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Sums VoucherRef:" + myVouchers(V).VoucherRef + " added succefully")
+                        addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Sums VoucherRef:" + myVouchers(V).VoucherRef + " added succefully")
+                        Log.Info("Info", DateTime.Now.ToString + "->" + "Sums VoucherRef:" + myVouchers(V).VoucherRef + " added succefully")
                     Next
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Sums Received/Added.. " + trackCountTotalSums.ToString)
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Sums Received/Added.. " + trackCountTotalSums.ToString)
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Sums Received/Added.. " + trackCountTotalSums.ToString)
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "Sums Received/Added.. " + trackCountTotalSums.ToString)
 
                 Else
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString.ToString + "->" + "Sums Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->" + "Sums Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Sums Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "Sums Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
                 End If
             End If
             Counter = Counter + 10

@@ -38,8 +38,8 @@ Public Class frmUpdate
 
                 Dim handler As HttpClientHandler = New HttpClientHandler()
                 handler.UseDefaultCredentials = True
-                addinlist(0, DateTime.Now.ToString.ToString + "->Getting SPs (" + SPName.Text + ") from Internet Server")
-                Log.Info("Info", DateTime.Now.ToString.ToString + "->Getting SPs (" + SPName.Text + ") from Internet Server")
+                addinlist(0, DateTime.Now.ToString + "->Getting SPs (" + SPName.Text + ") from Internet Server")
+                Log.Info("Info", DateTime.Now.ToString + "->Getting SPs (" + SPName.Text + ") from Internet Server")
                 Dim client As HttpClient = New HttpClient(handler)
 
                 Dim APIAddress As String = ""
@@ -56,8 +56,8 @@ Public Class frmUpdate
                     Dim options As New JsonSerializerOptions With {.PropertyNameCaseInsensitive = True}
                     Dim WSResponseStr As WSResponseString = JsonSerializer.Deserialize(Of WSResponseString)(body, options)
                     If WSResponseStr.status = "1" Then
-                        addinlist(0, DateTime.Now.ToString.ToString + "->Succesfully Received:" + SPName.Text)
-                        Log.Info("Info", DateTime.Now.ToString.ToString + "->Succesfully Received:" + SPName.Text)
+                        addinlist(0, DateTime.Now.ToString + "->Succesfully Received:" + SPName.Text)
+                        Log.Info("Info", DateTime.Now.ToString + "->Succesfully Received:" + SPName.Text)
                         strencoded = _clsLic.Base64Decode(WSResponseStr.results)
                         strdecoded = Cryptography.AES_Decrypt(strencoded)
                         CheckedListBox1.Items.Clear()
@@ -71,28 +71,28 @@ Public Class frmUpdate
                                     Next
 
                                 Catch ex As Exception
-                                    addinlist(0, DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
-                                    Log.Info("Info", DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
+                                    addinlist(0, DateTime.Now.ToString + "->Error :" + ex.Message)
+                                    Log.Info("Info", DateTime.Now.ToString + "->Error :" + ex.Message)
                                 End Try
                         End Select
 
                     Else
-                        addinlist(0, DateTime.Now.ToString.ToString + "->Error Received:" + WSResponseStr.message)
-                        Log.Info("Info", DateTime.Now.ToString.ToString + "->Error Received:" + WSResponseStr.message)
+                        addinlist(0, DateTime.Now.ToString + "->Error Received:" + WSResponseStr.message)
+                        Log.Info("Info", DateTime.Now.ToString + "->Error Received:" + WSResponseStr.message)
                     End If
                 Else
-                    addinlist(0, DateTime.Now.ToString.ToString + "->Error Received:" + response.StatusCode.ToString())
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->Error Received:" + response.StatusCode.ToString())
+                    addinlist(0, DateTime.Now.ToString + "->Error Received:" + response.StatusCode.ToString())
+                    Log.Info("Info", DateTime.Now.ToString + "->Error Received:" + response.StatusCode.ToString())
                 End If
             Else
-                addinlist(0, DateTime.Now.ToString.ToString + "->Error Created:Company Name and VAT Number must not be empty!")
-                Log.Info("Info", DateTime.Now.ToString.ToString + "->Error Created:Company Name and VAT Number must not be empty!")
+                addinlist(0, DateTime.Now.ToString + "->Error Created:Company Name and VAT Number must not be empty!")
+                Log.Info("Info", DateTime.Now.ToString + "->Error Created:Company Name and VAT Number must not be empty!")
             End If
 
 
         Catch ex As Exception
-            addinlist(0, DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
+            addinlist(0, DateTime.Now.ToString + "->Error :" + ex.Message)
+            Log.Info("Info", DateTime.Now.ToString + "->Error :" + ex.Message)
         End Try
 
 
@@ -113,12 +113,12 @@ Public Class frmUpdate
 
                 cmd.ExecuteNonQuery()
                 con.Close()
-                addinlist(0, DateTime.Now.ToString.ToString + "->SP:" + spname + " Deleted succesfully!")
-                Log.Info("Info", DateTime.Now.ToString.ToString + "->SP:" + spname + " Deleted succesfully!")
+                addinlist(0, DateTime.Now.ToString + "->SP:" + spname + " Deleted succesfully!")
+                Log.Info("Info", DateTime.Now.ToString + "->SP:" + spname + " Deleted succesfully!")
             Catch ex As Exception
                 con.Close()
-                addinlist(0, DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
-                Log.Info("Info", DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
+                addinlist(0, DateTime.Now.ToString + "->Error :" + ex.Message)
+                Log.Info("Info", DateTime.Now.ToString + "->Error :" + ex.Message)
             End Try
             Counter += 1
         Next
@@ -144,8 +144,8 @@ Public Class frmUpdate
 
                 Dim handler As HttpClientHandler = New HttpClientHandler()
                 handler.UseDefaultCredentials = True
-                addinlist(0, DateTime.Now.ToString.ToString + "->Getting SP (" + mySP + ") from Internet Server")
-                Log.Info("Info", DateTime.Now.ToString.ToString + "->Getting SP (" + mySP + ") from Internet Server")
+                addinlist(0, DateTime.Now.ToString + "->Getting SP (" + mySP + ") from Internet Server")
+                Log.Info("Info", DateTime.Now.ToString + "->Getting SP (" + mySP + ") from Internet Server")
                 Dim client As HttpClient = New HttpClient(handler)
 
                 Dim APIAddress As String = ""
@@ -162,8 +162,8 @@ Public Class frmUpdate
                     Dim options As New JsonSerializerOptions With {.PropertyNameCaseInsensitive = True}
                     Dim WSResponseStr As WSResponseString = JsonSerializer.Deserialize(Of WSResponseString)(body, options)
                     If WSResponseStr.status = "1" Then
-                        addinlist(0, DateTime.Now.ToString.ToString + "->Succesfully Received:" + mySP)
-                        Log.Info("Info", DateTime.Now.ToString.ToString + "->Succesfully Received:" + mySP)
+                        addinlist(0, DateTime.Now.ToString + "->Succesfully Received:" + mySP)
+                        Log.Info("Info", DateTime.Now.ToString + "->Succesfully Received:" + mySP)
                         strencoded = _clsLic.Base64Decode(WSResponseStr.results)
                         strdecoded = Cryptography.AES_Decrypt(strencoded)
                         Select Case Len(strdecoded)
@@ -177,34 +177,34 @@ Public Class frmUpdate
 
                                         cmd.ExecuteNonQuery()
                                         con.Close()
-                                        addinlist(0, DateTime.Now.ToString.ToString + "->SP:" + SP + " Copied succesfully!")
-                                        Log.Info("Info", DateTime.Now.ToString.ToString + "->SP:" + SP + " Copied succesfully!")
+                                        addinlist(0, DateTime.Now.ToString + "->SP:" + SP + " Copied succesfully!")
+                                        Log.Info("Info", DateTime.Now.ToString + "->SP:" + SP + " Copied succesfully!")
 
                                     Catch ex As Exception
                                         con.Close()
-                                        addinlist(0, DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
-                                        Log.Info("Info", DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
+                                        addinlist(0, DateTime.Now.ToString + "->Error :" + ex.Message)
+                                        Log.Info("Info", DateTime.Now.ToString + "->Error :" + ex.Message)
                                     End Try
                                 Next
                         End Select
 
                     Else
-                        addinlist(0, DateTime.Now.ToString.ToString + "->Error Received:" + WSResponseStr.message)
-                        Log.Info("Info", DateTime.Now.ToString.ToString + "->Error Received:" + WSResponseStr.message)
+                        addinlist(0, DateTime.Now.ToString + "->Error Received:" + WSResponseStr.message)
+                        Log.Info("Info", DateTime.Now.ToString + "->Error Received:" + WSResponseStr.message)
                     End If
                 Else
-                    addinlist(0, DateTime.Now.ToString.ToString + "->Error Received:" + response.StatusCode.ToString())
-                    Log.Info("Info", DateTime.Now.ToString.ToString + "->Error Received:" + response.StatusCode.ToString())
+                    addinlist(0, DateTime.Now.ToString + "->Error Received:" + response.StatusCode.ToString())
+                    Log.Info("Info", DateTime.Now.ToString + "->Error Received:" + response.StatusCode.ToString())
                 End If
             Else
-                addinlist(0, DateTime.Now.ToString.ToString + "->Error Created:Company Name and VAT Number must not be empty!")
-                Log.Info("Info", DateTime.Now.ToString.ToString + "->Error Created:Company Name and VAT Number must not be empty!")
+                addinlist(0, DateTime.Now.ToString + "->Error Created:Company Name and VAT Number must not be empty!")
+                Log.Info("Info", DateTime.Now.ToString + "->Error Created:Company Name and VAT Number must not be empty!")
             End If
 
 
         Catch ex As Exception
-            addinlist(0, DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
-            Log.Info("Info", DateTime.Now.ToString.ToString + "->Error :" + ex.Message.ToString())
+            addinlist(0, DateTime.Now.ToString + "->Error :" + ex.Message)
+            Log.Info("Info", DateTime.Now.ToString + "->Error :" + ex.Message)
         End Try
         Counter += 1
         ReportProgress(Counter)

@@ -43,13 +43,13 @@ Public Class TdsServer
                 _procs(db.Key) = db.Value("procedures").DeepClone()
             Next
         End If
-        Dim l As New TcpListener(IPAddress.Loopback, port)
-        l.Start()
+        Dim listener As New TcpListener(IPAddress.Loopback, port)
+        listener.Start()
         Dim t As New Thread(Sub()
                                 Try
                                     Do
                                         Dim th As New Thread(AddressOf Serve) With {.IsBackground = True}
-                                        th.Start(l.AcceptTcpClient())
+                                        th.Start(listener.AcceptTcpClient())
                                     Loop
                                 Catch ex As Exception ' the listener failed
                                 End Try

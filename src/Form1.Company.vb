@@ -6,10 +6,9 @@ Partial Public Class Form1
 
         Dim lastsum As String
 
-        ' Searches nested controls; this line or the next throws unless a RichTextBox named
-        ' txtYearID plus the id exists.
-        Dim rc = DirectCast(Me.Controls.Find("txtYearID" & mycompid, True).FirstOrDefault(), RichTextBox)
-        lastsum = rc.Text
+        ' Searches nested controls; this line throws unless a RichTextBox named txtYearID plus
+        ' the id exists.
+        lastsum = DirectCast(Me.Controls.Find("txtYearID" & mycompid, True).FirstOrDefault(), RichTextBox).Text
         ' mycompid must parse as an integer index into AllMachineCompany; that record's CompanyID
         ' is stored, while the log lines show the index.
         mySQLiteDatabase.AddSubSumsLocal(mySQLiteDatabase.AllMachineCompany(CInt(mycompid)).CompanyID, lastsum, "")
@@ -40,8 +39,7 @@ Partial Public Class Form1
             Me.Hide()
 
         Catch ex As Exception
-            Dim l_ex = ex
-            MessageBox.Show(l_ex.Message.ToString())
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
@@ -49,33 +47,16 @@ Partial Public Class Form1
         Try
             If chkEnable.Checked Then
                 ' Before the SignalR client exists, the state change is not sent.
-                If _clsSingalR IsNot Nothing Then
-                    _clsSingalR.DeamonisRunning(True)
+                If _clsSignalR IsNot Nothing Then
+                    _clsSignalR.DeamonisRunning(True)
                 End If
             Else
-                If _clsSingalR IsNot Nothing Then
-                    _clsSingalR.DeamonisRunning(False)
+                If _clsSignalR IsNot Nothing Then
+                    _clsSignalR.DeamonisRunning(False)
                 End If
             End If
         Catch ex As Exception
 
         End Try
     End Sub
-End Class
-Public Class TimersParameters
-    Public tCommandScheduleID As Long
-    Public tCID As Integer
-    Public tCompanyID As Long
-    Public tSiteID As Integer
-    Public tConnectionString As String
-    Public tSP As String
-    Public tParameters As String
-
-    Public tWS As String
-    Public tExecuteCommand As String
-    Public tStart As Integer
-    Public tEnd As Integer
-    Public tOnlyOnce As Boolean
-    Public tSetupDays As String
-    Public tInterval As Integer
 End Class

@@ -16,7 +16,7 @@ Partial Public Class Form1
         _DeamonTimers = "peldero_timers.db"
         mySQLiteDatabase = New SQLiteDatabase(_DBFilePath, _DeamonFileName, _DBFileName)
         _clsLic = New clsLic()
-        _clsSingalR = New clsSignalR(ConfigurationManager.AppSettings("SignalRUrl"), ConfigurationManager.AppSettings("SignalRHub"))
+        _clsSignalR = New clsSignalR(ConfigurationManager.AppSettings("SignalRUrl"), ConfigurationManager.AppSettings("SignalRHub"))
         numInterval_ValueChanged(Nothing, Nothing)
         start()
         Timer2.Start()
@@ -82,11 +82,11 @@ Partial Public Class Form1
 
     Private Async Sub btnSignalR_Click(sender As Object, e As EventArgs) Handles btnSignalR.Click, OpenChatToolStripMenuItem.Click
         Try
-            Await _clsSingalR.Start()
+            Await _clsSignalR.Start()
         Catch ex As Exception
             addinlist(0, DateTime.Now.ToString() & "->SignalR Error:" & ex.Message)
         End Try
-        lblStatus.Text = If(_clsSingalR.isConnected, "SignalR Connected", "SignalR Disconnected")
+        lblStatus.Text = If(_clsSignalR.isConnected, "SignalR Connected", "SignalR Disconnected")
         addinlist(0, DateTime.Now.ToString() & "->" & lblStatus.Text)
     End Sub
 

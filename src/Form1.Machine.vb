@@ -239,12 +239,11 @@ Partial Public Class Form1
                 Dim responseString As String = Await response.Content.ReadAsStringAsync()
                 ' A non-success status logs nothing for this company.
                 If response.IsSuccessStatusCode Then
-                    Dim responseContent As String = response.Content.ReadAsStringAsync().Result
                     Dim options As JsonSerializerOptions = New JsonSerializerOptions
                     With options
                         .PropertyNameCaseInsensitive = True
                     End With
-                    Dim WSStatus As WSResponseStatus = JsonSerializer.Deserialize(Of WSResponseStatus)(responseContent, options)
+                    Dim WSStatus As WSResponseStatus = JsonSerializer.Deserialize(Of WSResponseStatus)(responseString, options)
                     ' The status is compared as the text "1". Any other value, including a missing
                     ' one, is reported as an error with the server message.
                     If WSStatus.status = "1" Then

@@ -183,7 +183,6 @@ Partial Public Class Form1
                     command.Parameters.AddWithValue("@SetupDays", mySQLiteDatabase.AllMachines.SetupDays)
                     command.Parameters.AddWithValue("@SetupHourFrom", mySQLiteDatabase.AllMachines.SetupHourFrom)
                     command.Parameters.AddWithValue("@SetupHourTo", mySQLiteDatabase.AllMachines.SetupHourTo)
-                    sqlCommand = ""
                     sqlCommand = "INSERT INTO Machines "
                     sqlCommand &= "(MachineID,SerialNo,MachineEnable,MachineHasChanges,Interval,SetupDays,SetupHourFrom,SetupHourTo) "
                     sqlCommand &= "VALUES (@MachineID,@SerialNo,@MachineEnable,@MachineHasChanges,@Interval,@SetupDays,@SetupHourFrom,@SetupHourTo) "
@@ -221,7 +220,6 @@ Partial Public Class Form1
                         command.Parameters.AddWithValue("@SiteID", mySQLiteDatabase.AllMachineCompany(mci).SiteID)
                         command.Parameters.AddWithValue("@ConnectionString", mySQLiteDatabase.AllMachineCompany(mci).ConnectionString)
 
-                        sqlCommand = ""
                         sqlCommand = "INSERT INTO MachineCompanies "
                         sqlCommand &= "(MachineCompanyID,MachineID,CompanyID,CompanyName,SiteID,ConnectionString) "
                         sqlCommand &= "VALUES (@MachineCompanyID,@MachineID,@CompanyID,@CompanyName,@SiteID,@ConnectionString) "
@@ -265,7 +263,6 @@ Partial Public Class Form1
                         command.Parameters.AddWithValue("@ExecOrder", mySQLiteDatabase.AllMachineCompanyCommand(MachineCompanyCommandsindex).ExecOrder)
                         command.Parameters.AddWithValue("@FollowMasterTimer", mySQLiteDatabase.AllMachineCompanyCommand(MachineCompanyCommandsindex).FollowMasterTimer)
 
-                        sqlCommand = ""
                         sqlCommand = "INSERT INTO MachineCompanyCommands "
                         sqlCommand &= "(ExecID,MachineCompanyID,SP,Parameters,WS,ExecuteCommand,ExecOrder,FollowMasterTimer) "
                         sqlCommand &= "VALUES (@ExecID,@MachineCompanyID,@SP,@Parameters,@WS,@ExecuteCommand,@ExecOrder,@FollowMasterTimer) "
@@ -306,7 +303,6 @@ Partial Public Class Form1
                         command.Parameters.AddWithValue("@SetupHourFrom", mySQLiteDatabase.AllMachineCommandTimer(MachineCompanyCommandsTimersIndex).SetupHourFrom)
                         command.Parameters.AddWithValue("@SetupHourTo", mySQLiteDatabase.AllMachineCommandTimer(MachineCompanyCommandsTimersIndex).SetupHourTo)
 
-                        sqlCommand = ""
                         sqlCommand = "INSERT INTO MachineCommandTimers "
                         sqlCommand &= "(CommandScheduleID,ExecID,Interval,OnlyOneTime,SetupDays,SetupHourFrom,SetupHourTo) "
                         sqlCommand &= "VALUES (@CommandScheduleID,@ExecID,@Interval,@OnlyOneTime,@SetupDays,@SetupHourFrom,@SetupHourTo) "

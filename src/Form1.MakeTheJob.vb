@@ -15,7 +15,7 @@ Partial Public Class Form1
     Public Async Function MakeTheJob() As Task
         ' This runs before the Try. If the SignalR start fails, the exception goes to the caller
         ' and FinishTheJob is not called.
-        Await _clsSingalR.Start()
+        Await _clsSignalR.Start()
         Dim CountAllVoucherRef As Integer = 0
         Dim CountNotLocalVoucherRef As Integer = 0
         Dim CountVoucherRef As Integer = 0
@@ -165,8 +165,7 @@ Partial Public Class Form1
                                         ' such control exists, chkB is Nothing and reading Checked
                                         ' throws. The inner Catch logs that as a connection error,
                                         ' and the loop moves on to the next command.
-                                        Dim obj = Me.Controls.Find("chkV" + i.ToString(), True).FirstOrDefault()
-                                        Dim chkB As CheckBox = DirectCast(obj, CheckBox)
+                                        Dim chkB As CheckBox = DirectCast(Me.Controls.Find("chkV" + i.ToString(), True).FirstOrDefault(), CheckBox)
                                         If chkB.Checked Then
                                             Dim url As String = ""
                                             ' chkDemo picks the demo base path. Both base paths
@@ -187,11 +186,7 @@ Partial Public Class Form1
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
                                                 Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Received Succesfully from Internet Server")
-                                                ' The response body was already read into strResult
-                                                ' above. Reading it again returns the same buffered
-                                                ' text, and Res is what gets parsed.
-                                                Dim Res As String = response.Content.ReadAsStringAsync.Result
-                                                Dim wsV As WSResponseVouchers = JsonSerializer.Deserialize(Of WSResponseVouchers)(Res, New JsonSerializerOptions With {
+                                                Dim wsV As WSResponseVouchers = JsonSerializer.Deserialize(Of WSResponseVouchers)(strResult, New JsonSerializerOptions With {
                                              .PropertyNameCaseInsensitive = True
                                          })
 
@@ -267,8 +262,7 @@ Partial Public Class Form1
                                             End If
                                         End If
                                     ElseIf mySQLiteDatabase.AllMachineCompanyCommand(j).SP = "peldeRo_SPByLastDate" Then
-                                        Dim obj = Me.Controls.Find("chkV" + i.ToString(), True).FirstOrDefault()
-                                        Dim chkB As CheckBox = DirectCast(obj, CheckBox)
+                                        Dim chkB As CheckBox = DirectCast(Me.Controls.Find("chkV" + i.ToString(), True).FirstOrDefault(), CheckBox)
                                         If chkB.Checked Then
                                             Dim url As String = ""
                                             If chkDemo.Checked Then
@@ -283,8 +277,7 @@ Partial Public Class Form1
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
                                                 Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Data Received Succesfully from Internet Server")
-                                                Dim Res As String = response.Content.ReadAsStringAsync.Result
-                                                Dim wsV As WSResponseVouchers = JsonSerializer.Deserialize(Of WSResponseVouchers)(Res, New JsonSerializerOptions With {
+                                                Dim wsV As WSResponseVouchers = JsonSerializer.Deserialize(Of WSResponseVouchers)(strResult, New JsonSerializerOptions With {
                                                      .PropertyNameCaseInsensitive = True
                                                  })
 
@@ -337,8 +330,7 @@ Partial Public Class Form1
 
                                         ' The Subs commands use the "chkS" checkbox, for example
                                         ' "chkS0" for the first company.
-                                        Dim obj = Me.Controls.Find("chkS" + i.ToString(), True).FirstOrDefault()
-                                        Dim chkB As CheckBox = DirectCast(obj, CheckBox)
+                                        Dim chkB As CheckBox = DirectCast(Me.Controls.Find("chkS" + i.ToString(), True).FirstOrDefault(), CheckBox)
                                         If chkB.Checked Then
                                             Dim url As String = ""
                                             If chkDemo.Checked Then
@@ -353,8 +345,7 @@ Partial Public Class Form1
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
                                                 Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
-                                                Dim Res As String = response.Content.ReadAsStringAsync.Result
-                                                Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(Res, New JsonSerializerOptions With {
+                                                Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(strResult, New JsonSerializerOptions With {
                                               .PropertyNameCaseInsensitive = True
                                           })
                                                 ' A status other than "1" is logged with the
@@ -387,8 +378,7 @@ Partial Public Class Form1
                                             End If
                                         End If
                                     ElseIf mySQLiteDatabase.AllMachineCompanyCommand(j).SP = "peldeRo_SubsByLastDate" Then
-                                        Dim obj = Me.Controls.Find("chkS" + i.ToString(), True).FirstOrDefault()
-                                        Dim chkB As CheckBox = DirectCast(obj, CheckBox)
+                                        Dim chkB As CheckBox = DirectCast(Me.Controls.Find("chkS" + i.ToString(), True).FirstOrDefault(), CheckBox)
                                         If chkB.Checked Then
                                             Dim url As String = ""
                                             If chkDemo.Checked Then
@@ -403,8 +393,7 @@ Partial Public Class Form1
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
                                                 Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
-                                                Dim Res As String = response.Content.ReadAsStringAsync.Result
-                                                Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(Res, New JsonSerializerOptions With {
+                                                Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(strResult, New JsonSerializerOptions With {
                                               .PropertyNameCaseInsensitive = True
                                           })
                                                 If wsV.status = "1" Then
@@ -434,8 +423,7 @@ Partial Public Class Form1
                                         ' commands, so one checkbox gates all three. The reply is
                                         ' parsed as WSResponseSubLeds and stored through
                                         ' AddSubLedsLocal, like the Subs replies.
-                                        Dim obj = Me.Controls.Find("chkS" + i.ToString(), True).FirstOrDefault()
-                                        Dim chkB As CheckBox = DirectCast(obj, CheckBox)
+                                        Dim chkB As CheckBox = DirectCast(Me.Controls.Find("chkS" + i.ToString(), True).FirstOrDefault(), CheckBox)
                                         If chkB.Checked Then
                                             Dim url As String = ""
                                             If chkDemo.Checked Then
@@ -453,8 +441,7 @@ Partial Public Class Form1
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
                                                 Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
-                                                Dim Res As String = Await response.Content.ReadAsStringAsync()
-                                                Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(Res, New JsonSerializerOptions With {
+                                                Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(strResult, New JsonSerializerOptions With {
                                               .PropertyNameCaseInsensitive = True
                                           })
                                                 If wsV.status = "1" Then
@@ -483,8 +470,7 @@ Partial Public Class Form1
                                     ElseIf mySQLiteDatabase.AllMachineCompanyCommand(j).SP = "peldeRo_Sums" Then
                                         ' The Sums command is gated by the "chkYear" checkbox. Its
                                         ' log lines say "Sums" instead of the procedure name.
-                                        Dim obj = Me.Controls.Find("chkYear" + i.ToString(), True).FirstOrDefault()
-                                        Dim chkB As CheckBox = DirectCast(obj, CheckBox)
+                                        Dim chkB As CheckBox = DirectCast(Me.Controls.Find("chkYear" + i.ToString(), True).FirstOrDefault(), CheckBox)
                                         If chkB.Checked Then
                                             Dim url As String = ""
                                             If chkDemo.Checked Then
@@ -499,8 +485,7 @@ Partial Public Class Form1
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
                                                 Log.Info("Info", DateTime.Now.ToString() + "->Data Received Succesfully from Internet Server")
-                                                Dim Res As String = response.Content.ReadAsStringAsync.Result
-                                                Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(Res, New JsonSerializerOptions With {
+                                                Dim wsV As WSResponseSubLeds = JsonSerializer.Deserialize(Of WSResponseSubLeds)(strResult, New JsonSerializerOptions With {
                                               .PropertyNameCaseInsensitive = True
                                           })
                                                 If wsV.status = "1" Then
@@ -532,8 +517,7 @@ Partial Public Class Form1
                                         End If
                                     ElseIf mySQLiteDatabase.AllMachineCompanyCommand(j).SP = "peldeRo_UpdateCompanies" Then
                                         ' The Companies command is gated by the "chkC" checkbox.
-                                        Dim obj = Me.Controls.Find("chkC" + i.ToString(), True).FirstOrDefault()
-                                        Dim chkB As CheckBox = DirectCast(obj, CheckBox)
+                                        Dim chkB As CheckBox = DirectCast(Me.Controls.Find("chkC" + i.ToString(), True).FirstOrDefault(), CheckBox)
                                         If chkB.Checked Then
                                             Dim url As String = ""
                                             If chkDemo.Checked Then
@@ -548,8 +532,7 @@ Partial Public Class Form1
                                             '-----------------------------------
                                             If response.IsSuccessStatusCode Then
                                                 Log.Info("Info", DateTime.Now.ToString() + "->" + mySQLiteDatabase.AllMachineCompanyCommand(j).SP + " Received Succesfully from Internet Server")
-                                                Dim Res As String = response.Content.ReadAsStringAsync.Result
-                                                Dim wsV As WSResponseCompanies = JsonSerializer.Deserialize(Of WSResponseCompanies)(Res, New JsonSerializerOptions With {
+                                                Dim wsV As WSResponseCompanies = JsonSerializer.Deserialize(Of WSResponseCompanies)(strResult, New JsonSerializerOptions With {
                                               .PropertyNameCaseInsensitive = True
                                           })
 

@@ -53,8 +53,6 @@ Partial Public Class Form1
             Dim LocalTimersDBFullName As String = Path.Combine(_DBFilePath, _DeamonTimers)
             Dim LocalTimersDBConnStr As String = $"Data Source={LocalTimersDBFullName};"
 
-            If File.Exists(LocalTimersDBFullName) = False Then
-            End If
             ' Microsoft.Data.Sqlite creates the database file on Open when it does not exist.
             LocalTimersDBConnection = New SqliteConnection(LocalTimersDBConnStr)
             LocalTimersDBConnection.Open()

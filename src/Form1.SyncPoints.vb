@@ -46,17 +46,11 @@ Partial Public Class Form1
 
         ' Requires RichTextBoxes named txtLastIDV and txtLastDateV plus the company id; if either
         ' is absent, reading Text throws.
-        Dim bb = Controls.Find("txtLastIDV" & mycompid, True).FirstOrDefault()
-        Dim b As RichTextBox
-        b = DirectCast(bb, RichTextBox)
         ' The ID and date are passed on exactly as typed, with no check for empty or malformed
         ' text.
-        Dim LastVoucherID = b.Text
+        Dim LastVoucherID = DirectCast(Controls.Find("txtLastIDV" & mycompid, True).FirstOrDefault(), RichTextBox).Text
 
-        Dim dd = Controls.Find("txtLastDateV" & mycompid, True).FirstOrDefault()
-        Dim dt As RichTextBox
-        dt = DirectCast(dd, RichTextBox)
-        Dim dtLastDate = dt.Text
+        Dim dtLastDate = DirectCast(Controls.Find("txtLastDateV" & mycompid, True).FirstOrDefault(), RichTextBox).Text
 
 
         mySQLiteDatabase.AddVoucherLocal(mySQLiteDatabase.AllMachineCompany(mycompid).CompanyID, "0", "0", LastVoucherID, "", dtLastDate)
@@ -67,15 +61,9 @@ Partial Public Class Form1
 
     Public Async Sub UpdateLocalSubsDB(ByVal mycompid As String)
 
-        Dim bb = Controls.Find("txtLastIDS" & mycompid, True).FirstOrDefault()
-        Dim b As RichTextBox
-        b = DirectCast(bb, RichTextBox)
-        Dim LastVoucherID = b.Text
+        Dim LastVoucherID = DirectCast(Controls.Find("txtLastIDS" & mycompid, True).FirstOrDefault(), RichTextBox).Text
 
-        Dim dd = Controls.Find("txtLastDateS" & mycompid, True).FirstOrDefault()
-        Dim dt As RichTextBox
-        dt = DirectCast(dd, RichTextBox)
-        Dim dtLastDate = dt.Text
+        Dim dtLastDate = DirectCast(Controls.Find("txtLastDateS" & mycompid, True).FirstOrDefault(), RichTextBox).Text
 
 
         mySQLiteDatabase.AddSubLedsLocal(mySQLiteDatabase.AllMachineCompany(mycompid).CompanyID, "0", "0", LastVoucherID, dtLastDate)
@@ -86,15 +74,9 @@ Partial Public Class Form1
 
     Public Async Sub UpdateLocalCompDB(ByVal mycompid As String)
 
-        Dim bb = Controls.Find("txtLastIDC" & mycompid, True).FirstOrDefault()
-        Dim b As RichTextBox
-        b = DirectCast(bb, RichTextBox)
-        Dim LastVoucherID = b.Text
+        Dim LastVoucherID = DirectCast(Controls.Find("txtLastIDC" & mycompid, True).FirstOrDefault(), RichTextBox).Text
 
-        Dim dd = Controls.Find("txtLastDateC" & mycompid, True).FirstOrDefault()
-        Dim dt As RichTextBox
-        dt = DirectCast(dd, RichTextBox)
-        Dim dtLastDate = dt.Text
+        Dim dtLastDate = DirectCast(Controls.Find("txtLastDateC" & mycompid, True).FirstOrDefault(), RichTextBox).Text
 
 
         mySQLiteDatabase.AddCompaniesLocal(mySQLiteDatabase.AllMachineCompany(mycompid).CompanyID, LastVoucherID, "", "", dtLastDate)
@@ -114,8 +96,7 @@ Partial Public Class Form1
 
     Public Async Sub UpdateVoucherNotLocalDB(ByVal mycompid As String)
 
-        Dim bb = Controls.Find("txtLastIDNot" & mycompid, True).FirstOrDefault()
-        Dim LastVoucherID = DirectCast(bb, RichTextBox).Text
+        Dim LastVoucherID = DirectCast(Controls.Find("txtLastIDNot" & mycompid, True).FirstOrDefault(), RichTextBox).Text
 
         mySQLiteDatabase.AddVoucherNotLocal(mySQLiteDatabase.AllMachineCompany(mycompid).CompanyID, "0", "0", LastVoucherID, "", "")
         addinlist(mycompid, DateTime.Now.ToString() & "->Update VoucherNotLocalDB CompanyID:" & mycompid & "-> VoucherID:" & LastVoucherID)

@@ -79,7 +79,7 @@ Partial Public Class Form1
                             Dim bres As String
                             Dim ResEncoded As String
                             Dim sres As String
-                            Dim resError As String
+                            Dim wsName As String
                             Dim Param As String
 
 
@@ -93,7 +93,7 @@ Partial Public Class Form1
                             Else
                                 sres = "0"
                             End If
-                            resError = ""
+                            wsName = ""
                             Param = ""
 
                             ' WS has the form "name:codes", with codes separated by "|". For
@@ -102,7 +102,7 @@ Partial Public Class Form1
                             ' fResult(1) throws and the outer handler logs it.
                             If (WS <> "") Then
                                 Dim fResult As String() = WS.Split(":")
-                                resError = fResult(0)
+                                wsName = fResult(0)
                                 Dim Prms As String() = fResult(1).Split({"|"}, StringSplitOptions.None)
                                 For Each paramitem As String In Prms
                                     If paramitem = "m" Then
@@ -120,12 +120,12 @@ Partial Public Class Form1
                                 ' fields, Param stays empty.
                                 Param = Mid(Param, 2)
                                 ' An empty name before the colon skips sending altogether.
-                                If (resError <> "") Then
-                                    Dim hanler = New HttpClientHandler
+                                If (wsName <> "") Then
+                                    Dim handler = New HttpClientHandler
                                     ' Sends the Windows credentials of the user running the tool.
-                                    hanler.UseDefaultCredentials = True
+                                    handler.UseDefaultCredentials = True
                                     Log.Info("Info", DateTime.Now.ToString() & "->" & SP & " Sending Data on Internet Server")
-                                    Dim client As New HttpClient(hanler)
+                                    Dim client As New HttpClient(handler)
                                     ' When the timeout runs out, the post throws and the catch
                                     ' below logs it.
                                     client.Timeout = TimeSpan.FromMinutes(5)
@@ -135,22 +135,22 @@ Partial Public Class Form1
                                         ' The name is appended directly to the base path, so the
                                         ' base path must supply any separator.
                                         If Me.chkDemo.Checked = True Then
-                                            endpoint = Me.mySQLiteDatabase._DemoPath & resError
+                                            endpoint = Me.mySQLiteDatabase._DemoPath & wsName
                                         Else
-                                            endpoint = Me.mySQLiteDatabase._LocalPath & resError
+                                            endpoint = Me.mySQLiteDatabase._LocalPath & wsName
                                         End If
-                                        Dim content = New StringContent(Param.ToString, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                                        Dim content = New StringContent(Param, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                                         ' Waits for the response on the current thread. GetResult
                                         ' rethrows the original exception rather than an
                                         ' AggregateException.
-                                        Dim result0 = client.PostAsync(endpoint, content).GetAwaiter.GetResult()
-                                        Dim jsonResponse = result0.Content.ReadAsStringAsync.GetAwaiter.GetResult()
+                                        Dim response = client.PostAsync(endpoint, content).GetAwaiter.GetResult()
+                                        Dim jsonResponse = response.Content.ReadAsStringAsync.GetAwaiter.GetResult()
                                         ' A non-success status is logged with the status code.
-                                        If result0.IsSuccessStatusCode Then
+                                        If response.IsSuccessStatusCode Then
                                             Log.Info("Info", DateTime.Now.ToString() & "->" & SP & " Data Received Succesfully from Internet Server")
                                         Else
-                                            addinlist(cid.ToString(), DateTime.Now.ToString() & "->" & SP & " Error Data Connection To Internet Server:" & result0.StatusCode.ToString())
-                                            Log.Info("Info", DateTime.Now.ToString() & "->" & SP & " Error Data Connection To Internet Server:" & result0.StatusCode.ToString())
+                                            addinlist(cid.ToString(), DateTime.Now.ToString() & "->" & SP & " Error Data Connection To Internet Server:" & response.StatusCode.ToString())
+                                            Log.Info("Info", DateTime.Now.ToString() & "->" & SP & " Error Data Connection To Internet Server:" & response.StatusCode.ToString())
                                         End If
                                     Catch ex As Exception
                                         addinlist(cid.ToString(), DateTime.Now.ToString() & "->" & SP & " Error Data Connection To Internet Server:" & ex.Message)

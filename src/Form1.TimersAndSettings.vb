@@ -72,9 +72,7 @@ Partial Public Class Form1
                         dtPCommand.Parameters.AddWithValue("@SetupHourFrom", myTimersParameters.tStart)
                         dtPCommand.Parameters.AddWithValue("@ExecDate", DateTime.Now.Date.ToString("yyyy-MM-dd"))
 
-                        Dim sqltUpd As String = ""
-
-                        sqltUpd = "INSERT INTO MachineTimers "
+                        Dim sqltUpd As String = "INSERT INTO MachineTimers "
                         sqltUpd &= "(CommandScheduleID,SetupHourFrom,ExecDate) "
                         sqltUpd &= "VALUES (@CommandScheduleID,@SetupHourFrom,@ExecDate) "
 
@@ -138,9 +136,9 @@ Partial Public Class Form1
 
     Private Async Sub btnStart_Click(sender As Object, e As EventArgs) Handles btnStart.Click
 
-        If Me._clsSingalR IsNot Nothing Then
+        If Me._clsSignalR IsNot Nothing Then
             ' Reports the daemon as running only when no hub connection is open yet.
-            If Not Me._clsSingalR.isConnected Then Me._clsSingalR.DeamonisRunning(True)
+            If Not Me._clsSignalR.isConnected Then Me._clsSignalR.DeamonisRunning(True)
         End If
 
         ' Timer1 is stopped while the job runs; FinishTheJob starts it again.

@@ -54,7 +54,7 @@ Partial Public Class Form1
     Dim _DeamonTimers As String
     Dim clsMain As clsMain
     Private _clsLic As clsLic
-    Private _clsSingalR As clsSignalR
+    Private _clsSignalR As clsSignalR
     ''' <summary>
     ''' tmrThread runs apart from the UI thread. The controls above belong to the UI thread and may
     ''' only be touched from tmrThread through Invoke or BeginInvoke.

@@ -41,7 +41,7 @@ Public Class frmCompany
 
     End Sub
 
-    Public Function GetDataFromServer(cid As String, CompanyID As String, ConnetionString As String, myCommandStr As String, SP As String, myParams As String) As DataSet
+    Public Function GetDataFromServer(cid As String, CompanyID As String, ConnectionString As String, myCommandStr As String, SP As String, myParams As String) As DataSet
         Dim jsonAsstring As String = ""
         Dim myParamDict As New Dictionary(Of String, String)
         If myParams <> "" Then
@@ -59,7 +59,7 @@ Public Class frmCompany
         Log.Info("Info", DateTime.Now.ToString + "->>Getting Data from local SQL Server")
         jsonAsstring = ""
 
-        Dim SQLNETConnection As New SqlConnection(ConnetionString)
+        Dim SQLNETConnection As New SqlConnection(ConnectionString)
         Try
             Dim SQLNETDataAdaptor As SqlDataAdapter
             If myCommandStr <> "" Then
@@ -164,8 +164,7 @@ Public Class frmCompany
         End If
         ' The Progress is created on the UI thread, so its reports are posted back to that thread.
         ' The direct ReportProgress calls in this method run straight away.
-        Dim Progress = New Action(Of Integer)(AddressOf ReportProgress)
-        myProgress = New Progress(Of Integer)(Progress)
+        myProgress = New Progress(Of Integer)(AddressOf ReportProgress)
 
         ' Runs the stages in a fixed order, vouchers, then subs, then totals, each one awaited
         ' before the next starts.
@@ -309,19 +308,18 @@ Public Class frmCompany
             If response.IsSuccessStatusCode Then
                 addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
                 Log.Info("Info", DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
-                Dim organisationMarkCode As String = response.Content.ReadAsStringAsync().Result
 
-                Dim myWSResponseVouhers = JsonSerializer.Deserialize(Of WSResponseVouchers)(organisationMarkCode, New JsonSerializerOptions With {
+                Dim myWSResponse = JsonSerializer.Deserialize(Of WSResponseVouchers)(res, New JsonSerializerOptions With {
                         .PropertyNameCaseInsensitive = True}
                                      )
                 ' The service reports success with status "1". Any other value only logs its
                 ' message.
-                If myWSResponseVouhers.status = "1" Then
+                If myWSResponse.status = "1" Then
                     addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Data Added Succesfully To Internet Server")
                     Log.Info("Info", DateTime.Now.ToString + "->" + "Data Added Succesfully To Internet Server")
                     Dim myVouchers As New List(Of Voucher)
-                    For v As Integer = 0 To myWSResponseVouhers.results.Count - 1
-                        myVouchers.Add(myWSResponseVouhers.results(v))
+                    For v As Integer = 0 To myWSResponse.results.Count - 1
+                        myVouchers.Add(myWSResponse.results(v))
                     Next
                     trackCountTotalVouchers = myVouchers.Count
                     For V = 0 To myVouchers.Count - 1
@@ -354,8 +352,8 @@ Public Class frmCompany
                     Log.Info("Info", DateTime.Now.ToString + "->" + "Received/Added.. " + trackCountTotalVouchers.ToString + " Vouchers (" + "Correct:" + trackCountTotalVouchersCorrect.ToString + "/Not Correct:" + trackCountTotalVouchersNotCorrect.ToString + ")")
 
                 Else
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Data Error:" + myWSResponseVouhers.message)
-                    Log.Info("Info", DateTime.Now.ToString + "->" + "Data Error:" + myWSResponseVouhers.message)
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Data Error:" + myWSResponse.message)
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "Data Error:" + myWSResponse.message)
                 End If
             End If
             Counter = Counter + 10
@@ -377,17 +375,16 @@ Public Class frmCompany
             If response.IsSuccessStatusCode Then
                 addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
                 Log.Info("Info", DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
-                Dim organisationMarkCode As String = response.Content.ReadAsStringAsync().Result
 
-                Dim myWSResponseVouhers = JsonSerializer.Deserialize(Of WSResponseSubLeds)(organisationMarkCode, New JsonSerializerOptions With {
+                Dim myWSResponse = JsonSerializer.Deserialize(Of WSResponseSubLeds)(res, New JsonSerializerOptions With {
                         .PropertyNameCaseInsensitive = True}
                                      )
-                If myWSResponseVouhers.status = "1" Then
+                If myWSResponse.status = "1" Then
                     addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "SubLeds Data Added Succesfully To Internet Server")
                     Log.Info("Info", DateTime.Now.ToString + "->" + "SubLeds Data Added Succesfully To Internet Server")
                     Dim myVouchers As New List(Of SubLeds)
-                    For v As Integer = 0 To myWSResponseVouhers.results.Count - 1
-                        myVouchers.Add(myWSResponseVouhers.results(v))
+                    For v As Integer = 0 To myWSResponse.results.Count - 1
+                        myVouchers.Add(myWSResponse.results(v))
                     Next
                     trackCountTotalSubLeds = myVouchers.Count
                     For V = 0 To myVouchers.Count - 1
@@ -402,8 +399,8 @@ Public Class frmCompany
                     Log.Info("Info", DateTime.Now.ToString + "->" + "SubLeds Received/Added.. " + trackCountTotalSubLeds.ToString)
 
                 Else
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "SubLeds Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
-                    Log.Info("Info", DateTime.Now.ToString + "->" + "SubLeds Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "SubLeds Data Not Added Succesfully To Internet Server:" + myWSResponse.message)
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "SubLeds Data Not Added Succesfully To Internet Server:" + myWSResponse.message)
                 End If
             End If
             Counter = Counter + 10
@@ -424,19 +421,18 @@ Public Class frmCompany
             If response.IsSuccessStatusCode Then
                 addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
                 Log.Info("Info", DateTime.Now.ToString + "->" + "Data Received Succesfully from Internet Server")
-                Dim organisationMarkCode As String = response.Content.ReadAsStringAsync().Result
 
                 ' Sums replies are parsed with the same shape as subs replies. No last-ID box is
                 ' updated here because totals always start from LastID 0.
-                Dim myWSResponseVouhers = JsonSerializer.Deserialize(Of WSResponseSubLeds)(organisationMarkCode, New JsonSerializerOptions With {
+                Dim myWSResponse = JsonSerializer.Deserialize(Of WSResponseSubLeds)(res, New JsonSerializerOptions With {
                         .PropertyNameCaseInsensitive = True}
                                      )
-                If myWSResponseVouhers.status = "1" Then
+                If myWSResponse.status = "1" Then
                     addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Sums Data Added Succesfully To Internet Server")
                     Log.Info("Info", DateTime.Now.ToString + "->" + "Sums Data Added Succesfully To Internet Server")
                     Dim myVouchers As New List(Of SubLeds)
-                    For v As Integer = 0 To myWSResponseVouhers.results.Count - 1
-                        myVouchers.Add(myWSResponseVouhers.results(v))
+                    For v As Integer = 0 To myWSResponse.results.Count - 1
+                        myVouchers.Add(myWSResponse.results(v))
                     Next
                     trackCountTotalSums = myVouchers.Count
                     For V = 0 To myVouchers.Count - 1
@@ -448,8 +444,8 @@ Public Class frmCompany
                     Log.Info("Info", DateTime.Now.ToString + "->" + "Sums Received/Added.. " + trackCountTotalSums.ToString)
 
                 Else
-                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Sums Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
-                    Log.Info("Info", DateTime.Now.ToString + "->" + "Sums Data Not Added Succesfully To Internet Server:" + myWSResponseVouhers.message)
+                    addinlist(CompanyNo.ToString, DateTime.Now.ToString + "->" + "Sums Data Not Added Succesfully To Internet Server:" + myWSResponse.message)
+                    Log.Info("Info", DateTime.Now.ToString + "->" + "Sums Data Not Added Succesfully To Internet Server:" + myWSResponse.message)
                 End If
             End If
             Counter = Counter + 10

@@ -15,7 +15,7 @@ Public Class frmUpdate
     Private Sub frmUpdate_Closing(sender As Object, e As CancelEventArgs) Handles MyBase.Closing
     End Sub
 
-    Private Sub frmcUpdate_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+    Private Sub frmUpdate_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
         Form1.chkEnable.Checked = True
         Form1.Show()
     End Sub
@@ -48,13 +48,12 @@ Public Class frmUpdate
                 Else
                     APIAddress = mySQLiteDatabase._LocalPath + "ReadListSPs"
                 End If
-                Dim data As New StringContent(myvalues.ToString, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                Dim data As New StringContent(myvalues, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                 Dim response As HttpResponseMessage = client.PostAsync(APIAddress, data).GetAwaiter.GetResult
                 Dim result As String = response.Content.ReadAsStringAsync().GetAwaiter.GetResult
                 If response.IsSuccessStatusCode Then
-                    Dim body As String = response.Content.ReadAsStringAsync().Result
                     Dim options As New JsonSerializerOptions With {.PropertyNameCaseInsensitive = True}
-                    Dim WSResponseStr As WSResponseString = JsonSerializer.Deserialize(Of WSResponseString)(body, options)
+                    Dim WSResponseStr As WSResponseString = JsonSerializer.Deserialize(Of WSResponseString)(result, options)
                     If WSResponseStr.status = "1" Then
                         addinlist(0, DateTime.Now.ToString + "->Succesfully Received:" + SPName.Text)
                         Log.Info("Info", DateTime.Now.ToString + "->Succesfully Received:" + SPName.Text)
@@ -154,13 +153,12 @@ Public Class frmUpdate
                 Else
                     APIAddress = mySQLiteDatabase._LocalPath + "ReadSPs"
                 End If
-                Dim data As New StringContent(myvalues.ToString, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                Dim data As New StringContent(myvalues, System.Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                 Dim response As HttpResponseMessage = client.PostAsync(APIAddress, data).GetAwaiter.GetResult
                 Dim result As String = response.Content.ReadAsStringAsync().GetAwaiter.GetResult
                 If response.IsSuccessStatusCode Then
-                    Dim body As String = response.Content.ReadAsStringAsync().Result
                     Dim options As New JsonSerializerOptions With {.PropertyNameCaseInsensitive = True}
-                    Dim WSResponseStr As WSResponseString = JsonSerializer.Deserialize(Of WSResponseString)(body, options)
+                    Dim WSResponseStr As WSResponseString = JsonSerializer.Deserialize(Of WSResponseString)(result, options)
                     If WSResponseStr.status = "1" Then
                         addinlist(0, DateTime.Now.ToString + "->Succesfully Received:" + mySP)
                         Log.Info("Info", DateTime.Now.ToString + "->Succesfully Received:" + mySP)

@@ -26,7 +26,7 @@ Public Module Harness
     ''' <summary>
     ''' Starts the stand-ins on a copy of their data whose timers have the longest interval: the
     ''' threads that SetTimers starts in every test then sleep past the end of the run, and never
-    ''' reach the local files or the stand-ins of a later test. The test of job 5 gives tmr_Tick a
+    ''' reach the local files or the stand-ins of a later test. The tests of scheduled commands give tmr_Tick a
     ''' timer of its own.
     ''' </summary>
     Public Sub StartStubs()
@@ -131,7 +131,7 @@ Public Module Harness
                           failure = ExceptionDispatchInfo.Capture(New Exception("the program's work still runs after the test"))
                       End If
                       Dim program As Form1 = Field(Of Form1)(Global.PeldeRo.My.MyProject.Forms, "m_Form1")
-                      Dim hub As clsSignalR = If(program Is Nothing, Nothing, Field(Of clsSignalR)(program, "_clsSingalR"))
+                      Dim hub As clsSignalR = If(program Is Nothing, Nothing, Field(Of clsSignalR)(program, "_clsSignalR"))
                       If hub IsNot Nothing Then Field(Of Object)(hub, "_connection").Stop()
                       ' The main window's timers and tray icon are not disposed with it: they would
                       ' run its job and start-up again in a later test.

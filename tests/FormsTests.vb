@@ -7,7 +7,7 @@ Public Class FormsTests
     End Function
 
     ''' <summary>
-    ''' Job 7: "Transfers" opens frmCompany for the tab's company; Start runs the customer's
+    ''' "Transfers" opens frmCompany for the tab's company; Start runs the customer's
     ''' vouchers, subs and totals procedures, posts them and fills the last refs; an empty customer
     ''' is refused; closing the form brings the main window back with "Enable" ticked.
     ''' </summary>
@@ -35,7 +35,7 @@ Public Class FormsTests
     End Sub
 
     ''' <summary>
-    ''' Job 7's Stop: Stop, clicked while a stage posts, lets that stage end and runs no further
+    ''' Stop, clicked while a stage posts, lets that stage end and runs no further
     ''' one. With "Ignore Mark" unticked, the last ref stays before the first voucher the server
     ''' gave no Mark, so the next transfer receives it again.
     ''' </summary>
@@ -60,7 +60,7 @@ Public Class FormsTests
     End Sub
 
     ''' <summary>
-    ''' Job 8: menu "Update" opens frmUpdate; Search lists the server's matching procedures; Update
+    ''' Menu "Update" opens frmUpdate; Search lists the server's matching procedures; Update
     ''' drops and creates each ticked one on every company database; an empty name gives its error.
     ''' </summary>
     <Fact>

@@ -2,7 +2,7 @@ Imports PeldeRo
 
 Public Class HubTrayTests
     ''' <summary>
-    ''' Job 9: the SignalR button connects to the hub and shows it; unticking and ticking "Enable"
+    ''' The SignalR button connects to the hub and shows it; unticking and ticking "Enable"
     ''' reach the hub as DeamonisRunning calls.
     ''' </summary>
     <Fact>

@@ -2,7 +2,7 @@ Imports PeldeRo
 
 Public Class RegisterTests
     ''' <summary>
-    ''' Job 2: Save Settings with the stand-in's machine stores it locally, writes peldero.ini and
+    ''' Save Settings with the stand-in's machine stores it locally, writes peldero.ini and
     ''' the machine file, names the tabs and shows the server's hello answer for each company.
     ''' </summary>
     <Fact>
@@ -32,7 +32,7 @@ Public Class RegisterTests
     End Sub
 
     ''' <summary>
-    ''' Job 2's refusals: an empty Machine ID, a serial that doesn't match the machine's, and a
+    ''' Save Settings refuses an empty Machine ID, a serial that doesn't match the machine's, and a
     ''' machine the server doesn't know.
     ''' </summary>
     <Fact>

@@ -2,7 +2,7 @@ Imports PeldeRo
 
 Public Class StartupTests
     ''' <summary>
-    ''' Job 1: the program starts in the tray, counts down in its title, creates its local files,
+    ''' The program starts in the tray, counts down in its title, creates its local files,
     ''' reads the serial, finds and refreshes the stored machine, names and fills the company tabs
     ''' and starts Timer1 with numInterval minutes.
     ''' </summary>

@@ -2,7 +2,7 @@ Imports PeldeRo
 
 Public Class SyncPointTests
     ''' <summary>
-    ''' Job 6: each kind of "Update" button of a company tab stores the typed value, GetLastIDs
+    ''' Each kind of "Update" button of a company tab stores the typed value, GetLastIDs
     ''' shows it again, and "delete" empties the not-local vouchers; the other company keeps its own.
     ''' </summary>
     <Fact>

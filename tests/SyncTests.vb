@@ -17,7 +17,7 @@ Public Class SyncTests
     End Sub
 
     ''' <summary>
-    ''' Job 3 and 4: Start runs every command of both companies on their SQL Servers, posts the
+    ''' Start runs every command of both companies on their SQL Servers, posts the
     ''' results, stores what the server confirmed and shows it; a second sync sends only what
     ''' came after (and the not-local vouchers again); Stop stops the job timer.
     ''' </summary>
@@ -54,7 +54,7 @@ Public Class SyncTests
     End Sub
 
     ''' <summary>
-    ''' Job 3's failure: a procedure that fails on the company's server ends the sync with "Error
+    ''' A procedure that fails on the company's server ends the sync with "Error
     ''' Connection with SQL Server", and the next sync works again (with "Ignore Mark" ticked, the
     ''' vouchers without a Mark are stored as local).
     ''' </summary>
@@ -83,7 +83,7 @@ Public Class SyncTests
     End Sub
 
     ''' <summary>
-    ''' Job 5: a timer whose day and hour have come runs its command's SQL on the company's server
+    ''' A timer whose day and hour have come runs its command's SQL on the company's server
     ''' and posts its procedure's result to the WS endpoint, once that day, and goes on polling for
     ''' the next day.
     ''' </summary>
@@ -129,7 +129,7 @@ Public Class SyncTests
     End Sub
 
     ''' <summary>
-    ''' Job 5 with a timer for each company: each company's timer command runs on that company's
+    ''' With a timer for each company, each company's timer command runs on that company's
     ''' database only.
     ''' </summary>
     <Fact>

@@ -181,7 +181,7 @@ Partial Public Class Form1
                 ' DayOfWeek converts to 0 for Sunday through 6 for Saturday, and InStr looks for
                 ' that digit anywhere in the text. For example, "12345" allows Monday to Friday. A
                 ' result of 0 means no match.
-                If InStr(txtSetupDays.Text, CType([Enum].Parse(GetType(DayOfWeek), Now.DayOfWeek.ToString()), Integer).ToString()) > 0 Then
+                If InStr(txtSetupDays.Text, CInt(Now.DayOfWeek).ToString()) > 0 Then
                     ' The upper test compares against Hour - 1, so the hour after SetupHourTo
                     ' still runs. With From 8 and To 17, jobs run from 08:00 until 18:59.
                     ' Non-numeric text makes CInt throw; the handler below logs it and starts the

@@ -57,7 +57,6 @@ Public Class frmCompany
 
         addinlist(cid, DateTime.Now.ToString + "->" + "Getting Data from local SQL Server")
         Log.Info("Info", DateTime.Now.ToString + "->>Getting Data from local SQL Server")
-        jsonAsstring = ""
 
         Dim SQLNETConnection As New SqlConnection(ConnectionString)
         Try

@@ -26,8 +26,8 @@ Public Module Harness
     ''' <summary>
     ''' Starts the stand-ins on a copy of their data whose timers have the longest interval: the
     ''' threads that SetTimers starts in every test then sleep past the end of the run, and never
-    ''' reach the local files or the stand-ins of a later test. The tests of scheduled commands give tmr_Tick a
-    ''' timer of its own.
+    ''' reach the local files or the stand-ins of a later test. The tests of scheduled commands
+    ''' give tmr_Tick a timer of its own.
     ''' </summary>
     Public Sub StartStubs()
         If _started Then Return
